@@ -1,0 +1,59 @@
+Partial Class frmConfirmOrders
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents bgwGetPendingOrder As System.ComponentModel.BackgroundWorker
+    Public WithEvents tmrGetPendingOrder As System.Windows.Forms.Timer
+    Protected Friend WithEvents tbOrder As System.Windows.Forms.TabControl
+    Friend WithEvents tbConfirmOrders As System.Windows.Forms.TabPage
+    Friend WithEvents UcProgressBar1 As EvdeRix.ucProgressBar
+    Friend WithEvents pnlReminder As System.Windows.Forms.Panel
+    Friend WithEvents lblReminder As System.Windows.Forms.Label
+    Friend WithEvents pnlStatus As System.Windows.Forms.Panel
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents TableLayoutPanel1 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents btnClear As System.Windows.Forms.Button
+    Friend WithEvents btn0 As System.Windows.Forms.Button
+    Friend WithEvents btnConfirm As System.Windows.Forms.Button
+    Friend WithEvents btn9 As System.Windows.Forms.Button
+    Friend WithEvents btn8 As System.Windows.Forms.Button
+    Friend WithEvents btn7 As System.Windows.Forms.Button
+    Friend WithEvents btn6 As System.Windows.Forms.Button
+    Friend WithEvents btn5 As System.Windows.Forms.Button
+    Friend WithEvents btn4 As System.Windows.Forms.Button
+    Friend WithEvents btn3 As System.Windows.Forms.Button
+    Friend WithEvents btn2 As System.Windows.Forms.Button
+    Friend WithEvents btn1 As System.Windows.Forms.Button
+    Friend WithEvents tbSettings As System.Windows.Forms.TabPage
+    Friend WithEvents TableLayoutPanel2 As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents UpgradeApp As System.Windows.Forms.Button
+    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents btnSchedule As System.Windows.Forms.Button
+    Friend WithEvents btnOpenCloseRest As System.Windows.Forms.Button
+    Friend WithEvents btnRcptPrnt As System.Windows.Forms.Button
+    Friend WithEvents btnChangePrinter As System.Windows.Forms.Button
+    Friend WithEvents btnConfigDetail As System.Windows.Forms.Button
+    Friend WithEvents btnGetTestOrder As System.Windows.Forms.Button
+    Friend WithEvents btnChkConnection As System.Windows.Forms.Button
+    Friend WithEvents btnCloseWindow As System.Windows.Forms.Button
+    Friend WithEvents btnChkOrders As System.Windows.Forms.Button
+    Friend WithEvents tbOldOrders As System.Windows.Forms.TabPage
+    Friend WithEvents lblRestName As System.Windows.Forms.Label
+    Friend WithEvents lblClose As System.Windows.Forms.Label
+    Friend WithEvents lblOrderNo As System.Windows.Forms.Label
+    Friend WithEvents pnlBody As System.Windows.Forms.Panel
+    Friend WithEvents lblTime As System.Windows.Forms.Label
+    Friend WithEvents lblDate As System.Windows.Forms.Label
+    Friend WithEvents lblRestSer As System.Windows.Forms.Label
+    Friend WithEvents lblOrderTime As System.Windows.Forms.Label
+    Friend WithEvents lblOrderDt As System.Windows.Forms.Label
+    Friend WithEvents lblOrderNo1 As System.Windows.Forms.Label
+    Friend WithEvents lblOrderAmt As System.Windows.Forms.Label
+    Friend WithEvents lblMOP As System.Windows.Forms.Label
+    Friend WithEvents bgwShowStatus As System.ComponentModel.BackgroundWorker
+    Friend WithEvents UcStatusBar1 As EvdeRix.ucStatusBar
+    Public WithEvents tmrPollOrderQ As System.Windows.Forms.Timer
+    Public WithEvents tmrShowDateTime As System.Windows.Forms.Timer
+    Public WithEvents tmrShowStatus As System.Windows.Forms.Timer
+    Public WithEvents tmrNextOrder As System.Windows.Forms.Timer
+End Class
