@@ -94,7 +94,7 @@ Partial Public Class frmConfirmOrders
             ' The single-row set with Status "Pending" is saved under the order number, and
             ' DisplayOrderOnUI reads it back by that number.
             sXML = ds.GetXml
-            SaveFileOnDisk(OrderNumber, ".xml", sXML)
+            FileIO.SaveFileOnDisk(OrderNumber, ".xml", sXML)
 
         Catch ex As Exception
             CreateErrorLog(ex)

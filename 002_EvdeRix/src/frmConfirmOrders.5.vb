@@ -16,7 +16,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class frmConfirmOrders
     Inherits Form
 
-    Private Declare Function InternetGetConnectedState Lib "wininet.dll" (ByRef lpSFlags As Integer, ByVal dwReserved As Integer) As Boolean
 
 
     ''' <summary>

@@ -326,6 +326,5 @@ Partial Public Class frmConfirmOrders
     Public Delegate Sub OnError(ByVal sender As Object, ByVal ex As Exception)
     Public Delegate Sub OnMessage(ByVal sender As Object, ByVal msg As jabber.protocol.client.Message)
     Public Delegate Sub OnRegistered(ByVal sender As Object, ByVal iq As jabber.protocol.client.IQ)
-    Public Delegate Sub StopReceivingOrder()
 
 End Class

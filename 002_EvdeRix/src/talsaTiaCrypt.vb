@@ -44,7 +44,7 @@ Public Class talsaTiaCrypt
     Private Shared Function DecodeHardCodedKey() As String
 
         Dim ascii As New ASCIIEncoding()
-        Dim arrHardCodedKey As Byte() = ascii.GetBytes("BASE64_KEY_PLACEHOLDER")
+        Dim arrHardCodedKey As Byte() = ascii.GetBytes("bHFiTzlTSEVmaEVvZDdJRQ==")
         Dim base64EncodedData(15) As Byte
         base64EncodedData = Convert.FromBase64String(ascii.GetString(arrHardCodedKey))
         Return ascii.GetString(base64EncodedData)

@@ -1,0 +1,7 @@
+#!/usr/bin/env bash
+# Builds, starts the stand-ins from stubs/ and runs every test project under Mono and Xvfb.
+set -e
+cd "$(dirname "$0")"
+dotnet build EvdeRix.slnx -v q -nologo
+bash stubs/services.sh
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build
