@@ -15,7 +15,7 @@ Namespace Global.RestAdminBL
         Public Shared ClientLocationId As String = ""
         Public Shared ClientMachineId As String = ""
         Public Shared ClientIP As String = ""
-        Public Shared DefaultPrinter As String = ""
+        Public Shared DefaultPrinter As String
         Public Shared DefaultPrinterPort As String = ""
         Public Shared DefaultPrinterDriver As String = ""
         Public Shared NumOfCopies As String = "1"
@@ -35,13 +35,13 @@ Namespace Global.RestAdminBL
         Public Shared SOUND_TYPE As String = "1"
         Public Shared BeepWOConnectivity As String = "false"
         Public Shared PrintWOConnectivity As String = "false"
-        Public Shared DisplayConnectivityStatus As String = ""
+        Public Shared DisplayConnectivityStatus As String
         Public Shared RestaurantName As String = ""
         Public Shared IMSenderUserName As String = ""
         Public Shared IMServerIP As String = ""
         Public Shared IMRegistrationKey As String = ""
         Public Shared JabberServerName As String = ""
-        Public Shared JabberNetworkHost As String = ""
+        Public Shared JabberNetworkHost As String
         Public Shared JabberSenderName As String = ""
         Public Shared AdminUsername As String = ""
         Public Shared AdminPassword As String = ""

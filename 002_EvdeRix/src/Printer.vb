@@ -440,7 +440,7 @@ Private Shared Function WriteProfileString( _
         strOldPrinter = GetWindowsDefaultPrinter()
         ChangeWindowsPrinter(Config.DefaultPrinter)
         Try
-            Dim objDoc As New System.Windows.Forms.WebBrowser()
+            Dim objDoc As New WebBrowser()
             IERegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
 
             If IERegKey IsNot Nothing Then
@@ -485,7 +485,7 @@ Private Shared Function WriteProfileString( _
     End Sub
 
     Private Sub PrintHTML(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
-        Dim objDoc As System.Windows.Forms.WebBrowser = CType(sender, System.Windows.Forms.WebBrowser)
+        Dim objDoc As WebBrowser = CType(sender, WebBrowser)
         Try
             objDoc.Print()
 

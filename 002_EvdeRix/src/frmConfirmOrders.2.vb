@@ -212,9 +212,8 @@ Partial Public Class frmConfirmOrders
 
             End If
 
-            ' Windows paths are case-insensitive, so this is the same file that is read as
-            ' IMmessages.xml.
-            ds.WriteXml(CommonClass.GetDataStartupPath & "DATA\IMMESSAGES\IMMessages.xml", XmlWriteMode.WriteSchema)
+            ' Spelled as where it is read: Linux file names are case-sensitive.
+            ds.WriteXml(CommonClass.GetDataStartupPath & "DATA\IMMESSAGES\IMmessages.xml", XmlWriteMode.WriteSchema)
 
         Catch ex As UnauthorizedAccessException
             MessageBox.Show("Application does not have write permission. Please enable write permission to c:/iM360 folder, its sub-folders and files.", "Permission Issue", MessageBoxButtons.OK)

@@ -318,7 +318,7 @@ Partial Public Class frmConfirmOrders
 
         DisplayOrderOnUI(NextOrderDataRow)
         If IsNothing(NextOrderDataRow) Then
-            lblStatus.Text = "No Order to Confirm"
+            lblStatus.Text = "No Order To Confirm"
         End If
 
         TrayMenu.Items(0).Enabled = False

@@ -506,7 +506,7 @@ Partial Public Class frmConfirmOrders
                 ' OrderNumber must contain "_". The part before the first one names the subfolder,
                 ' so order "1042_7" maps to <orders>\1042\1042_7.pdf. Only the first selected row
                 ' is used, and a missing PDF does nothing.
-                strPath = GetPathForOrderFiles() & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Substring(0, grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.IndexOf("_")) & "\" & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Trim() & ".pdf"
+                strPath = GetPathForOrderFiles() & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Substring(0, grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.IndexOf("_")) & Path.DirectorySeparatorChar & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Trim() & ".pdf"
                 Dim ph As Printer = New Printer
                 If File.Exists(strPath) Then
                     ph.PrintDocument(strPath, 1)
@@ -524,10 +524,15 @@ Partial Public Class frmConfirmOrders
         Dim currentrowindex As Integer
         For currentrowindex = 0 To grdOldOrders.RowCount - 1
             If grdOldOrders.Rows(currentrowindex).Selected = True Then
-                strPath = GetPathForOrderFiles() & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Substring(0, grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.IndexOf("_")) & "\" & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Trim() & ".pdf"
+                strPath = GetPathForOrderFiles() & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Substring(0, grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.IndexOf("_")) & Path.DirectorySeparatorChar & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Trim() & ".pdf"
                 If File.Exists(strPath) Then
-                    ' Opens the PDF with whatever program the shell associates with .pdf.
-                    System.Diagnostics.Process.Start(strPath)
+                    ' Opens the PDF with whatever program the shell associates with .pdf. On Linux that is
+                    ' xdg-open, named here because Mono's shell open gives up before trying it.
+                    If Environment.OSVersion.Platform = PlatformID.Unix Then
+                        System.Diagnostics.Process.Start("xdg-open", """" & strPath & """")
+                    Else
+                        System.Diagnostics.Process.Start(strPath)
+                    End If
                 End If
                 Exit For
             End If

@@ -51,6 +51,7 @@ Partial Public Class frmConfirmOrders
                         If fileExists Then
                             My.Computer.FileSystem.DeleteDirectory(strFilename, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                         End If
+                        My.Computer.FileSystem.CreateDirectory(strFilename) ' Mono's DownloadFile doesn't create it as .NET's does
                         My.Computer.Network.DownloadFile(strDownloadUrl, strFilename & "prap" & dblNewVer.ToString & ".zip")
                         Dim zipArchiver As New ZipForge
                         Dim strArguments As String
@@ -65,7 +66,7 @@ Partial Public Class frmConfirmOrders
                         End Try
 
 
-                        Dim MSIFILE As String = strFilename & "prap" & dblNewVer.ToString & "\prAp" & dblNewVer.ToString & ".MSI"
+                        Dim MSIFILE As String = strFilename & "prap" & dblNewVer.ToString & "\prap" & dblNewVer.ToString & ".msi"
                         strArguments = "/qb+"
 
                         Dim clsProcess As Process
@@ -122,20 +123,22 @@ Partial Public Class frmConfirmOrders
             jabberClient1.Port = 5223
             jabberClient1.SSL = True
 
-            jid = New JID(jabberClient1.User, jabberClient1.Server, Nothing)
-
             AsyncSocket.UntrustedRootOK = True
 
-            With jabberClient1
-                AddHandler .OnMessage, AddressOf JabberClient1_OnMessage
-                AddHandler .OnError, AddressOf JabberClient1_OnError
-                AddHandler .OnConnect, AddressOf JabberClient1_OnConnect
+            ' The handlers are added on the first call only: each AddHandler adds one more call per event.
+            If jid Is Nothing Then
+                With jabberClient1
+                    AddHandler .OnMessage, AddressOf JabberClient1_OnMessage
+                    AddHandler .OnError, AddressOf JabberClient1_OnError
+                    AddHandler .OnConnect, AddressOf JabberClient1_OnConnect
 
-                AddHandler .OnAuthenticate, AddressOf JabberClient1_OnAuthenticate
-                AddHandler .OnDisconnect, AddressOf jabberClient1_OnDisconnect
-                AddHandler .OnAuthError, AddressOf jabberClient1_OnAuthError
-                AddHandler .OnRegistered, AddressOf jabberClient1_OnRegistered
-            End With
+                    AddHandler .OnAuthenticate, AddressOf JabberClient1_OnAuthenticate
+                    AddHandler .OnDisconnect, AddressOf jabberClient1_OnDisconnect
+                    AddHandler .OnAuthError, AddressOf jabberClient1_OnAuthError
+                    AddHandler .OnRegistered, AddressOf jabberClient1_OnRegistered
+                End With
+            End If
+            jid = New JID(jabberClient1.User, jabberClient1.Server, Nothing)
             jabberClient1.Connect()
 
         End If

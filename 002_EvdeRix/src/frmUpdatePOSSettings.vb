@@ -541,10 +541,10 @@ Public Class frmUpdatePOSSettings
 
                     objmenu = New OnlineOrderProcessing.Menus
 
-                    ' Requiring ":\" accepts only a drive-letter path. The status messages this
-                    ' routine writes into the same label have no ":\", so they are never taken for
-                    ' a file.
-                    If lblStatus1.Text.Trim = "" Or lblStatus1.Text.Trim.Contains(":\") = False Then
+                    ' Requiring a rooted path accepts only a full file path. The status messages
+                    ' this routine writes into the same label are not rooted, so they are never
+                    ' taken for a file.
+                    If lblStatus1.Text.Trim = "" Or Path.IsPathRooted(lblStatus1.Text.Trim) = False Then
                         lblStatus1.BackColor = Color.Red
                         lblStatus1.ForeColor = Color.White
                         lblStatus1.Text = "Please Select A Menu XML File First"

@@ -34,3 +34,51 @@ Public Module StandIn
         Next
     End Sub
 End Module
+
+''' <summary>Reaches the forms' private handlers and controls, as a click on them would.</summary>
+Public Module FormDriver
+    Private Const Members As Reflection.BindingFlags = Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public
+
+    Public Sub Handle(ByVal form As Object, ByVal handler As String, Optional ByVal sender As Object = Nothing)
+        form.GetType().GetMethod(handler, Members).Invoke(form, {sender, EventArgs.Empty})
+    End Sub
+
+    Public Function Ctl(Of T)(ByVal form As Object, ByVal name As String) As T
+        Return CType(form.GetType().GetField("_" & name, Members).GetValue(form), T)
+    End Function
+
+    Public Function Text(ByVal form As Object, ByVal name As String) As String
+        Return Ctl(Of Control)(form, name).Text
+    End Function
+
+    ''' <summary>
+    ''' Answers every message box shown while the result is alive with the given button (the
+    ''' first button when the box has no such one), and keeps the texts it answered.
+    ''' </summary>
+    Public Function Answer(ByVal result As DialogResult) As DialogAnswerer
+        Return New DialogAnswerer(result)
+    End Function
+
+    Public Class DialogAnswerer
+        Implements IDisposable
+        Public ReadOnly Texts As New List(Of String)
+        Private ReadOnly timer As New Timer With {.Interval = 100}
+
+        Public Sub New(ByVal result As DialogResult)
+            AddHandler timer.Tick, Sub()
+                                       For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso f.GetType().Name.Contains("MessageBox")).ToList()
+                                           ' Mono's message box draws its text itself, from the field msgbox_text.
+                                           Texts.Add(box.Text & "|" & CStr(box.GetType().GetField("msgbox_text", Members).GetValue(box)))
+                                           Dim buttons = box.Controls.OfType(Of Button)().ToList()
+                                           Dim button = If(buttons.FirstOrDefault(Function(b) b.DialogResult = result), buttons.FirstOrDefault())
+                                           If button IsNot Nothing Then button.PerformClick() Else box.Close()
+                                       Next
+                                   End Sub
+            timer.Start()
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+End Module

@@ -1,0 +1,79 @@
+Imports System.Xml
+
+Public Class OrderTests
+
+    ''' <summary>Feeds an order to the stand-in and presses Check Orders; returns its number.</summary>
+    Public Shared Function ReceiveOrder(ByVal form As EvdeRix.frmConfirmOrders, ByVal orderId As Integer, Optional ByVal code As String = "78") As String
+        Dim number = "ETB_" & orderId
+        StandIn.Send("feed?OrderId=" & orderId & "&OrderNumber=" & number & "&ConfirmationCode=" & code)
+        ' Orders left waiting by an earlier run come first: check until this one has arrived.
+        For tries = 1 To 10
+            Handle(form, "btnChkOrders_Click")
+            If File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")) Then Exit For
+        Next
+        Return number
+    End Function
+
+    Private Shared Sub Press(ByVal form As EvdeRix.frmConfirmOrders, ByVal keys As String)
+        For Each key In keys
+            Handle(form, "ConfirmationCode_Click", Ctl(Of Button)(form, "btn" & key))
+        Next
+    End Sub
+
+    Private Shared Function Index(ByVal file As String) As String
+        Return IO.File.ReadAllText(CommonTasks.GetStartupPathForDataFiles() & file)
+    End Function
+
+    <Fact>
+    Public Sub CheckOrders_SavesQueuesReportsCountsAndShowsTheOrder()
+        Using form = MainWindowTests.FirstRun()
+            Dim number = ReceiveOrder(form, 401)
+            Assert.True(File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")))
+            Assert.Contains(number, Index("OrderIndex.xml"))
+            Assert.Contains("New order arrived #" & number, EvdeRix.frmConfirmOrders.StatusStack.Cast(Of String)())
+            Assert.Contains("OrderReceivedStatus" & vbTab & "OrderId=401", StandIn.Log())
+            Assert.Equal(1, EvdeRix.frmConfirmOrders.intCurOrderCnt)
+            Assert.Equal(number, Text(form, "lblOrderNo"))
+            Assert.Equal("Today", Text(form, "lblOrderDt"))
+            Assert.Equal("$15.50", Text(form, "lblOrderAmt"))
+            Assert.Equal("New", Text(form, "lblReminder"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RightCode_ConfirmsAtTheServerAndArchivesTheOrder()
+        Using form = MainWindowTests.FirstRun()
+            Dim number = ReceiveOrder(form, 402, "45")
+            ' A person takes a moment: the archive keeps orders queued before the second it is written.
+            Threading.Thread.Sleep(1100)
+            Press(form, "45")
+            Handle(form, "btnConfirm_Click")
+            Assert.Contains("setConfirmation" & vbTab & "OrderId=402" & vbTab & "ConfirmStatus=Success" & vbTab & "ConfirmationCode=45", StandIn.Log())
+            Assert.Contains(number, Index("OldOrderIndex.xml"))
+            Assert.Equal("No Order To Confirm", Text(form, "lblStatus"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub WrongCodeAndClear_KeepTheOrderWaiting()
+        Using form = MainWindowTests.FirstRun()
+            ReceiveOrder(form, 403, "45")
+            Press(form, "99")
+            Handle(form, "btnClear_Click")
+            Assert.Equal("", Text(form, "lblStatus"))
+            Press(form, "44")
+            Handle(form, "btnConfirm_Click")
+            Assert.Equal("Wrong Code !", Text(form, "lblStatus"))
+            Assert.DoesNotContain("OrderId=403" & vbTab & "ConfirmStatus", StandIn.Log())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EmptyQueue_HasNoOrderToConfirm()
+        Using form = MainWindowTests.FirstRun()
+            Press(form, "12")
+            Handle(form, "btnConfirm_Click")
+            Assert.Equal("No Order To Confirm", Text(form, "lblStatus"))
+        End Using
+    End Sub
+End Class
