@@ -1,0 +1,51 @@
+Public Class CountdownTests
+
+    Private Shared Sub Pump(ByVal seconds As Double)
+        Dim deadline = Now.AddSeconds(seconds)
+        Do While Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    Private Shared Function StatusBar(ByVal form As EvdeRix.frmConfirmOrders) As String
+        Handle(form, "tmrShowStatus_Tick")
+        Return Text(Ctl(Of EvdeRix.ucStatusBar)(form, "UcStatusBar1"), "lblStatus")
+    End Function
+
+    <Fact>
+    Public Sub PendingOrder_WarnsInsideWtoThenTimesOut()
+        Using form = MainWindowTests.FirstRun()
+            Config.TotalTimeOut = "3000"
+            Config.WTO = "3000"
+            Dim number = OrderTests.ReceiveOrder(form, 411)
+            form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
+            Assert.Matches("^Only \d seconds remaining to confirm order # " & number & "$", StatusBar(form))
+            Pump(4)
+            Assert.Equal("Timed Out", Text(form, "lblStatus"))
+            Assert.Matches(number & "</OrderNumber>\s*<Status>TimeOut<", IO.File.ReadAllText(CommonTasks.GetStartupPathForDataFiles() & "OldOrderIndex.xml"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AutoConfirm_ConfirmsAtTheServerWhenTheTimeRunsOut()
+        Using form = MainWindowTests.FirstRun()
+            Config.TotalTimeOut = "2000"
+            Config.AutoConfirm = "true"
+            OrderTests.ReceiveOrder(form, 412, "61")
+            Pump(3)
+            Assert.Contains("setConfirmation" & vbTab & "OrderId=412" & vbTab & "ConfirmStatus=Success" & vbTab & "ConfirmationCode=61", StandIn.Log())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SeveralOrders_CountTheOnesStillToConfirm()
+        Using form = MainWindowTests.FirstRun()
+            For id = 413 To 415
+                OrderTests.ReceiveOrder(form, id)
+            Next
+            form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
+            Assert.Equal("2 more order(s) to confirm..", StatusBar(form))
+        End Using
+    End Sub
+End Class
