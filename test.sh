@@ -4,4 +4,6 @@ set -e
 cd "$(dirname "$0")"
 dotnet build EvdeRix.slnx -v q -nologo
 bash stubs/services.sh
+# The PDF viewer and reader stand-ins (stubs/pdfreader), behind any installed ones.
+export PATH="$PATH:$PWD/stubs/pdfreader"
 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build

@@ -324,7 +324,8 @@ Public Class MyPrintHandler
         End If
 
         Dim size As SizeF = ev.Graphics.MeasureString(str, fnt, 35)
-        ev.Graphics.DrawString(str, fnt, brsh, rect)
+        ' NoClip: Mono's libgdiplus clips away all but the first boxed text when printing.
+        ev.Graphics.DrawString(str, fnt, brsh, rect, New StringFormat(StringFormatFlags.NoClip))
         yPos = yPos + yStep
         '   Keep track of units printed
         CurrentUnit = CurrentUnit + 1

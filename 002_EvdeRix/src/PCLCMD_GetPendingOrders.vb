@@ -281,6 +281,7 @@ Public Class PCLCMD_GetPendingOrders
                             frmConfirmOrders.strHTML = GetOrderHTML(cmdResponseXML, ClientType)
                             printMargin = getMargin(ClientType)
                             If storeNumOfCopies > 1 Then
+                                thrdPdf.Join() ' the copies are strHTML, which thrdPdf makes
                                 frmConfirmOrders.copyHTML = strHTML
                             Else
                                 frmConfirmOrders.copyHTML = ""

@@ -20,8 +20,8 @@ namespace OnlineOrderProcessing
         /// <summary>Set by the host: decrypts the settings file's values in place; unset, they are read as stored.</summary>
         public static Action<DataSet> DecryptTable { get; set; }
 
-        /// <summary>The stand-in POS database as shipped beside this library; changes go to a copy in DataFolder.</summary>
-        private static string ShippedDatabase => Path.Combine(Path.GetDirectoryName(typeof(PosLink).Assembly.Location), "PosDatabase.xml");
+        /// <summary>The stand-in POS database as shipped beside the program; changes go to a copy in DataFolder.</summary>
+        private static string ShippedDatabase => Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PosDatabase.xml");
         private static string WorkingDatabase => Path.Combine(DataFolder, "PosDatabase.xml");
 
         internal static DataSet LoadDatabase()

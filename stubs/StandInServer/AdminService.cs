@@ -26,7 +26,7 @@ static class AdminService
             var body = JsonNode.Parse(await new StreamReader(request.Body).ReadToEndAsync());
             req = JsonNode.Parse(Encoding.UTF8.GetString(Convert.FromBase64String((string)body["postdata"]))).AsObject();
         }
-        catch (Exception e) when (e is JsonException or FormatException or ArgumentNullException or InvalidOperationException or NullReferenceException)
+        catch (Exception)
         {
             Store.Log($"{endpoint}\tResult=Bad request");
             return Results.BadRequest();

@@ -2,10 +2,10 @@
 // POSCatcherRequest JSON encrypted the way the client's talsaTiaCrypt does it; this file mirrors that
 // scheme: TripleDES (CBC, PKCS7) with the IV's first 8 bytes and a 16-byte key whose first bytes
 // (as many as the key string has characters) are the SHA1 of the key's ASCII bytes zero-padded to
-// 16, the rest those padded bytes. GetNCCOrderXML answers the order that the order stand-in served
-// (served/<OrderId>.xml) as the NCC terminal's REQUEST / SUBMIT_ORDER document, with #$#EMPID#$#
-// where the employee id goes; an order it never served gets an empty answer. Also starts the NCC
-// terminal stand-in (NccTerminal.cs).
+// 16, the rest those padded bytes (given here as its 24-byte form K1 K2 K1, which OpenSSL takes).
+// GetNCCOrderXML answers the order that the order stand-in served (served/<OrderId>.xml) as the
+// NCC terminal's REQUEST / SUBMIT_ORDER document, with #$#EMPID#$# where the employee id goes; an
+// order it never served gets an empty answer. Also starts the NCC terminal stand-in (NccTerminal.cs).
 using System.Globalization;
 using System.Security.Cryptography;
 using System.Text;
@@ -31,7 +31,7 @@ static class PosCatcher
         Encoding.ASCII.GetBytes(key, 0, key.Length, shared, 0);
         var hash = SHA1.HashData(shared);
         Array.Copy(hash, shared, key.Length);
-        return shared;
+        return shared.Concat(shared.Take(8)).ToArray();
     }
 
     static string Decrypt(string text)
@@ -126,7 +126,7 @@ static class PosCatcher
             Notes(Store.Setting("CommentPLU"), V(item, "SpecialInstructions"), 1);
             if (V(item, "NameOfThePerson") != "")
             {
-                Line("PLU", Store.Setting("GroupPLU"), Rule, 1, "1", "AMOUNT", "0");
+                Line("PLU", Store.Setting("GroupPLU"), "Group Name", 1, "1", "AMOUNT", "0");
                 Notes(Store.Setting("GroupPLU"), V(item, "NameOfThePerson"), 2);
             }
         }

@@ -18,6 +18,9 @@ var app = builder.Build();
 app.UseStaticFiles(new StaticFileOptions { FileProvider = new PhysicalFileProvider(Path.Combine(AppContext.BaseDirectory, "static")) });
 PrinterServer.Map(app);
 OrderServer.Map(app);
+PdfConverter.Map(app);
+PosCatcher.Map(app);
+AdminService.Map(app);
 PosMenuService.Map(app);
 
 Console.WriteLine($"StandInServer listening on http://127.0.0.1:{Store.Port}/, data in {Store.Dir}");

@@ -3,6 +3,7 @@
 using System;
 using System.IO;
 using System.IO.Compression;
+using System.Runtime.InteropServices;
 using System.Text.RegularExpressions;
 using ComponentAce.Compression.Archiver;
 
@@ -36,7 +37,8 @@ namespace ComponentAce.Compression.ZipForge
 
         /// <summary>
         /// Extracts the entries whose name matches the mask (* and ?, case ignored) into BaseDir,
-        /// keeping their folders and overwriting files already there.
+        /// keeping their folders and overwriting files already there; on Unix an entry's stored
+        /// permission bits (e.g. executable) are kept too.
         /// </summary>
         public void ExtractFiles(string fileMask)
         {
@@ -54,6 +56,9 @@ namespace ComponentAce.Compression.ZipForge
                     string target = Path.Combine(baseDir, entry.FullName.Replace('/', Path.DirectorySeparatorChar));
                     Directory.CreateDirectory(Path.GetDirectoryName(target));
                     entry.ExtractToFile(target, true);
+                    int mode = (entry.ExternalAttributes >> 16) & 0x1FF; // Unix permission bits, when the zip holds them
+                    if (mode != 0 && Environment.OSVersion.Platform == PlatformID.Unix)
+                        chmod(target.Replace('\\', '/'), mode); // the name as MONO_IOMAP maps it
                 }
             }
             catch (Exception ex) when (ex is IOException || ex is InvalidDataException || ex is UnauthorizedAccessException)
@@ -62,6 +67,9 @@ namespace ComponentAce.Compression.ZipForge
                     ArchiverException.CannotExtract, ex);
             }
         }
+
+        [DllImport("libc", SetLastError = true)]
+        private static extern int chmod(string path, int mode);
 
         public void CloseArchive()
         {

@@ -27,12 +27,13 @@ Public Class OrderTests
     <Fact>
     Public Sub CheckOrders_SavesQueuesReportsCountsAndShowsTheOrder()
         Using form = MainWindowTests.FirstRun()
+            Dim countedToday = EvdeRix.frmConfirmOrders.intCurOrderCnt
             Dim number = ReceiveOrder(form, 401)
             Assert.True(File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")))
             Assert.Contains(number, Index("OrderIndex.xml"))
             Assert.Contains("New order arrived #" & number, EvdeRix.frmConfirmOrders.StatusStack.Cast(Of String)())
             Assert.Contains("OrderReceivedStatus" & vbTab & "OrderId=401", StandIn.Log())
-            Assert.Equal(1, EvdeRix.frmConfirmOrders.intCurOrderCnt)
+            Assert.Equal(countedToday + 1, EvdeRix.frmConfirmOrders.intCurOrderCnt)
             Assert.Equal(number, Text(form, "lblOrderNo"))
             Assert.Equal("Today", Text(form, "lblOrderDt"))
             Assert.Equal("$15.50", Text(form, "lblOrderAmt"))

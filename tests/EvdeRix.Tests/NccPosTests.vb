@@ -1,0 +1,39 @@
+Imports System.Net
+Imports System.Threading
+Imports System.Xml.Linq
+
+Public Class NccPosTests
+
+    <Fact>
+    Public Sub ReceivedOrderReachesTheTerminalWithTheEmployeeAndItsItems()
+        StandIn.FreshConfig()
+        Config.EmployeeId = New Random().Next(1000, 10000).ToString()
+        StandIn.Send("feed?OrderId=9009&OrderNumber=ETB_9009")
+
+        Dim pending As New PCLCMD_GetPendingOrders()
+        pending.processCommand()
+        Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
+        For i As Integer = 1 To 120
+            If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For
+            Thread.Sleep(500)
+        Next
+
+        Dim received As XElement
+        Using client As New WebClient()
+            client.Proxy = Nothing
+            received = XDocument.Parse(client.DownloadString(StandIn.Url & "ncc/last")).Root
+        End Using
+        Assert.Equal("SUBMIT_ORDER", received.Element("COMMAND").Value)
+        Assert.Equal(Config.EmployeeId, received.Element("LOGIN_CODE").Value)
+        Dim items = received.Element("ITEMS").Elements("LINE_ITEM").Select(Function(e) e.Element("ITEM_DESC")?.Value).ToList()
+        Assert.Contains("Sodas", items)
+        Assert.Contains("Sprite", items)
+        Assert.Contains("California Roll", items)
+
+        Dim errorLog As String = File.ReadAllText(CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "ErrorLog.txt")
+        Assert.Contains("Request : <?xml", errorLog)
+        Assert.Contains("<LOGIN_CODE>" & Config.EmployeeId & "</LOGIN_CODE>", errorLog)
+        Assert.Contains("Response : <?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<RESPONSE><COMMAND>SUBMIT_ORDER</COMMAND><STATUS>OK</STATUS>", errorLog)
+    End Sub
+
+End Class

@@ -1,0 +1,157 @@
+Imports System.Diagnostics
+
+''' <summary>Printing on the CUPS PDF printers (stubs/cups): what lands in the output folder is read back with pdftotext.</summary>
+Public Class PrintingTests
+    Private Const Out As String = "/var/spool/cups-pdf/out/"
+
+    Private Shared Function Run(ByVal program As String, ByVal arguments As String) As String
+        Using p = Process.Start(New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Dim output = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return output
+        End Using
+    End Function
+
+    ''' <summary>Keeps the forms running until a PDF printed since the given time holds every text; gives its text, or "".</summary>
+    Private Shared Function Printed(ByVal since As DateTime, ByVal ParamArray texts As String()) As String
+        Dim limit = Now.AddSeconds(60)
+        Do
+            Application.DoEvents()
+            For Each pdf In New DirectoryInfo(Out).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= since)
+                Dim text = Run("pdftotext", "-layout """ & pdf.FullName & """ -")
+                If texts.All(Function(t) text.Contains(t)) Then Return text
+            Next
+            Threading.Thread.Sleep(200)
+        Loop Until Now > limit
+        Return ""
+    End Function
+
+    ''' <summary>Presses Check Orders until the order has come: others' orders may wait before it, and each press takes one.</summary>
+    Private Shared Sub Receive(ByVal form As EvdeRix.frmConfirmOrders, ByVal number As String)
+        For i = 1 To 5
+            Handle(form, "btnChkOrders_Click")
+            If File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")) Then Exit For
+        Next
+    End Sub
+
+    Private Shared Function Within(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Within(c)))
+    End Function
+
+    Private Shared Function Status(ByVal form As EvdeRix.frmConfirmOrders) As String
+        Return Text(Ctl(Of Control)(form, "UcStatusBar1"), "lblStatus")
+    End Function
+
+    <Fact>
+    Public Sub NewOrder_PrintsTheSlipWithACopyPage()
+        Using form = MainWindowTests.FirstRun()
+            Config.NumOfCopies = "2"
+            Config.SOUND_ON = "true"
+            Dim since = Now
+            StandIn.Send("feed?OrderId=601&OrderNumber=PRT_601")
+            Receive(form, "PRT_601")
+            Dim text = Printed(since, "PRT_601", "COPY")
+            Dim pages = text.Split(ControlChars.FormFeed)
+            Assert.Contains("PRT_601", pages(0))
+            Assert.Contains("COPY", pages(1))
+            Assert.Contains("PRT_601", pages(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangedPrinter_SurvivesARestart()
+        Dim listed As New List(Of String)
+        Using form = MainWindowTests.FirstRun(), dialogs = Answer(DialogResult.OK), pick As New Timer With {.Interval = 100}
+            ' A first start takes the default printer.
+            Assert.Equal(Printer.GetWindowsDefaultPrinter(), Config.DefaultPrinter)
+            AddHandler pick.Tick, Sub()
+                                      For Each dialog In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal AndAlso Not f.GetType().Name.Contains("MessageBox")).ToList()
+                                          Dim combo = Within(dialog).OfType(Of ComboBox)().First(Function(c) c.Items.Contains("PDF"))
+                                          listed.AddRange(combo.Items.Cast(Of String)())
+                                          combo.SelectedItem = "PDF2"
+                                          dialog.AcceptButton.PerformClick()
+                                      Next
+                                  End Sub
+            pick.Start()
+            Handle(form, "btnChangePrinter_Click")
+            Assert.Contains(dialogs.Texts, Function(t) t.Contains("Printer Changed."))
+        End Using
+        Assert.Contains("PDF", listed)
+        Assert.Contains("PDF2", listed)
+        Config.DefaultPrinter = Nothing
+        Config.DefaultPrinterPort = ""
+        CommonTasks.ReadConfig()
+        Assert.Equal("PDF2", Config.DefaultPrinter)
+        Assert.Equal("cups-pdf:/", Config.DefaultPrinterPort)
+        Assert.Contains("CUPS-PDF", Config.DefaultPrinterDriver)
+    End Sub
+
+    <Fact>
+    Public Sub PausedPrinter_ShowsInTheStatusBar()
+        Using form = MainWindowTests.FirstRun()
+            Config.DefaultPrinter = "PDF2"
+            Try
+                Run("cupsdisable", "PDF2")
+                Handle(form, "tmrPrinterStatus_Tick")
+                Dim limit = Now.AddSeconds(20)
+                Do Until EvdeRix.frmConfirmOrders.StatusStack.Contains("Printer Paused...") OrElse Now > limit
+                    Application.DoEvents()
+                Loop
+            Finally
+                Run("cupsenable", "PDF2")
+            End Try
+            Handle(form, "tmrShowStatus_Tick")
+            Assert.Equal("Printer Paused...", Status(form))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub InternetWatch_ShowsTheStateAndPrintsLostAndRestored()
+        Using form = MainWindowTests.FirstRun(), dialogs = Answer(DialogResult.OK)
+            Config.PrintWOConnectivity = "true"
+            Config.SOUND_ON = "true"
+            Config.BeepWOConnectivity = "true"
+            Config.RestaurantName = "Printing Tests " & Now.Ticks
+            Dim since = Now
+            Try
+                Environment.SetEnvironmentVariable("WINSTUB_OFFLINE", "1")
+                Handle(form, "tmrInternetConn_Tick")
+                Assert.Equal("No Internet Connectivity! Online Orders will not be received!", Status(form))
+            Finally
+                Environment.SetEnvironmentVariable("WINSTUB_OFFLINE", Nothing)
+            End Try
+            Handle(form, "tmrInternetConn_Tick")
+            Assert.Equal("Waiting for orders...", Status(form))
+            Assert.NotEqual("", Printed(since, Config.RestaurantName, "Lost Internet Connection"))
+            Assert.NotEqual("", Printed(since, Config.RestaurantName, "Restored Internet Connection"))
+            Assert.Empty(dialogs.Texts)
+        End Using
+        Config.PrintWOConnectivity = "false"
+    End Sub
+
+    <Fact>
+    Public Sub ReceiptSetup_IsFollowedByTheNextTextReceipt()
+        Using form = MainWindowTests.FirstRun(), dialogs = Answer(DialogResult.OK)
+            Handle(form, "btnRcptPrnt_Click_1")
+            Dim setup = Application.OpenForms.OfType(Of EvdeRix.frmRcptPrntrSetup)().Single()
+            Ctl(Of ComboBox)(setup, "cmbReceiptFormat").Text = "TEXT"
+            Ctl(Of TextBox)(setup, "txtLineAboveSubTotal").Text = "~~ PRT 605 ~~"
+            Handle(setup, "btnSave_Click")
+            Config.ReceiptFormat = "HTML"
+            Config.LineAboveSubTotal = ""
+            CommonTasks.ReadConfig()
+
+            ' An order of client type 200 (a POS printer), which takes the text receipt.
+            Dim root = AppDomain.CurrentDomain.BaseDirectory
+            Do Until Directory.Exists(Path.Combine(root, "stubs"))
+                root = Path.GetDirectoryName(root.TrimEnd("/"c))
+            Loop
+            Dim order = File.ReadAllText(Path.Combine(root, "stubs/StandInServer/data/SampleOrder.xml")).Replace("<Code>100</Code>", "<Code>200</Code>")
+            Dim since = Now
+            StandIn.Send("feed?OrderId=605&OrderNumber=PRT_605", order)
+            Receive(form, "PRT_605")
+            Assert.NotEqual("", Printed(since, "PRT_605", "~~ PRT 605 ~~", "California Roll"))
+        End Using
+        Config.ReceiptFormat = "HTML"
+    End Sub
+End Class
