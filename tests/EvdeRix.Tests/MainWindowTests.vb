@@ -64,8 +64,8 @@ Public Class MainWindowTests
             Ctl(Of TextBox)(settings, "txtWTO").Text = "200"
             Handle(settings, "btnSave_Click")
             Assert.Contains(dialogs.Texts, Function(t) t.Contains("Warning Time Out must be less than Total Time Out"))
+            ' Saving closes the dialog; a refused save leaves it open.
+            Assert.True(settings.Visible)
         End Using
-        CommonTasks.ReadConfig()
-        Assert.NotEqual("100000", Config.TotalTimeOut)
     End Sub
 End Class
