@@ -6,4 +6,6 @@ dotnet build EvdeRix.slnx -v q -nologo
 bash stubs/services.sh
 # The PDF viewer and reader stand-ins (stubs/pdfreader), behind any installed ones.
 export PATH="$PATH:$PWD/stubs/pdfreader"
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build
+# The tests empty the program's data folder: give them their own.
+export XDG_DATA_HOME="${XDG_DATA_HOME:-$(mktemp -d)}"
+MONO_IOMAP=all timeout 50m xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build

@@ -6,12 +6,10 @@ Public Class NccPosTests
 
     <Fact>
     Public Sub ReceivedOrderReachesTheTerminalWithTheEmployeeAndItsItems()
-        StandIn.FreshConfig()
-        Config.EmployeeId = New Random().Next(1000, 10000).ToString()
-        StandIn.Send("feed?OrderId=9009&OrderNumber=ETB_9009")
-
-        Dim pending As New PCLCMD_GetPendingOrders()
-        pending.processCommand()
+        Using form = MainWindowTests.FirstRun()
+            Config.EmployeeId = New Random().Next(1000, 10000).ToString()
+            OrderTests.ReceiveOrder(form, 909)
+        End Using
         Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
         For i As Integer = 1 To 120
             If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For

@@ -23,9 +23,10 @@ Public Module StandIn
         End Using
     End Function
 
-    ''' <summary>Empties the data folder and loads the served ConfigSettings.xml into Config, as a first run does.</summary>
+    ''' <summary>Empties the data folder, makes its DATA folders and loads the served ConfigSettings.xml into Config, as a first run does.</summary>
     Public Sub FreshConfig()
         If Directory.Exists(CommonTasks.GetDataStartupPath()) Then Directory.Delete(CommonTasks.GetDataStartupPath(), True)
+        Directory.CreateDirectory(CommonTasks.GetPathForOrderFiles())
         Dim ds As New DataSet()
         ds.ReadXml(New StringReader(Send("xml/NCC/1.0/ConfigSettings.xml")))
         For Each column As DataColumn In ds.Tables(0).Columns
