@@ -5,7 +5,7 @@ Public Class MainWindowTests
 
     ''' <summary>A first start: no config on disk, System Choice has set the version, the main window downloads the config.</summary>
     Public Shared Function FirstRun() As EvdeRix.frmConfirmOrders
-        If Directory.Exists(CommonTasks.GetDataStartupPath()) Then Directory.Delete(CommonTasks.GetDataStartupPath(), True)
+        StandIn.ClearData()
         Config.DefaultPrinter = Nothing
         ' What http_proxy does for the program: the fixed printer-server host reaches the stand-in.
         WebRequest.DefaultWebProxy = New WebProxy(StandIn.Url)

@@ -16,6 +16,18 @@ Public Module StandIn
         End Using
     End Function
 
+    ''' <summary>Deletes the data folder; an earlier test's order thread may still be writing its last files.</summary>
+    Public Sub ClearData()
+        For tries = 1 To 20
+            Try
+                If Directory.Exists(CommonTasks.GetDataStartupPath()) Then Directory.Delete(CommonTasks.GetDataStartupPath(), True)
+                Return
+            Catch ex As IOException
+                Threading.Thread.Sleep(250)
+            End Try
+        Next
+    End Sub
+
     Public Function Log() As String
         Using client As New WebClient()
             client.Proxy = Nothing
@@ -25,7 +37,7 @@ Public Module StandIn
 
     ''' <summary>Empties the data folder, makes its DATA folders and loads the served ConfigSettings.xml into Config, as a first run does.</summary>
     Public Sub FreshConfig()
-        If Directory.Exists(CommonTasks.GetDataStartupPath()) Then Directory.Delete(CommonTasks.GetDataStartupPath(), True)
+        ClearData()
         Directory.CreateDirectory(CommonTasks.GetPathForOrderFiles())
         Dim ds As New DataSet()
         ds.ReadXml(New StringReader(Send("xml/NCC/1.0/ConfigSettings.xml")))
