@@ -18,6 +18,8 @@ Public Class CountdownTests
         Using form = MainWindowTests.FirstRun()
             Config.TotalTimeOut = "3000"
             Config.WTO = "3000"
+            ' The test polls the queue itself; the form's 15 s poll would show the next state.
+            Ctl(Of Timer)(form, "tmrPollOrderQ").Stop()
             Dim number = OrderTests.ReceiveOrder(form, 411)
             form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
             Assert.Matches("^Only \d seconds remaining to confirm order # " & number & "$", StatusBar(form))

@@ -28,13 +28,13 @@ Public Class OrderTests
     Public Sub CheckOrders_SavesQueuesReportsCountsAndShowsTheOrder()
         Using form = MainWindowTests.FirstRun()
             Dim countedToday = EvdeRix.frmConfirmOrders.intCurOrderCnt
+            ' The status timer would take the announcement off the stack.
+            Ctl(Of Timer)(form, "tmrShowStatus").Stop()
             EvdeRix.frmConfirmOrders.StatusStack.Clear()
             Dim number = ReceiveOrder(form, 401)
             Assert.True(File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")))
             Assert.Contains(number, Index("OrderIndex.xml"))
-            ' The status timer may already have taken the message to the status bar.
-            Dim statusBar = Text(Ctl(Of Control)(form, "UcStatusBar1"), "lblStatus")
-            Assert.Contains("New order arrived #" & number, EvdeRix.frmConfirmOrders.StatusStack.Cast(Of String)().Append(statusBar))
+            Assert.Contains("New order arrived #" & number, EvdeRix.frmConfirmOrders.StatusStack.Cast(Of String)())
             Assert.Contains("OrderReceivedStatus" & vbTab & "OrderId=401", StandIn.Log())
             Assert.Equal(countedToday + 1, EvdeRix.frmConfirmOrders.intCurOrderCnt)
             Assert.Equal(number, Text(form, "lblOrderNo"))
