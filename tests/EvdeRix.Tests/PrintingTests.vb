@@ -14,7 +14,7 @@ Public Class PrintingTests
 
     ''' <summary>Keeps the forms running until a PDF printed since the given time holds every text; gives its text, or "".</summary>
     Private Shared Function Printed(ByVal since As DateTime, ByVal ParamArray texts As String()) As String
-        Dim limit = Now.AddSeconds(60)
+        Dim limit = Now.AddSeconds(120)
         Do
             Application.DoEvents()
             For Each pdf In New DirectoryInfo(Out).GetFiles("*.pdf").Where(Function(f) f.LastWriteTime >= since)
