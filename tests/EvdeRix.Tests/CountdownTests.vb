@@ -1,17 +1,13 @@
 Public Class CountdownTests
 
-    Private Shared Sub Pump(ByVal seconds As Double)
-        Dim deadline = Now.AddSeconds(seconds)
-        Do While Now < deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-    End Sub
-
     Private Shared Function StatusBar(ByVal form As EvdeRix.frmConfirmOrders) As String
         Handle(form, "tmrShowStatus_Tick")
-        Return Text(Ctl(Of EvdeRix.ucStatusBar)(form, "UcStatusBar1"), "lblStatus")
+        Return StatusBarText(form)
     End Function
+
+    Private Shared Sub PollOrderQ(ByVal form As EvdeRix.frmConfirmOrders)
+        form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
+    End Sub
 
     <Fact>
     Public Sub PendingOrder_WarnsInsideWtoThenTimesOut()
@@ -21,9 +17,9 @@ Public Class CountdownTests
             ' The test polls the queue itself; the form's 15 s poll would show the next state.
             Ctl(Of Timer)(form, "tmrPollOrderQ").Stop()
             Dim number = OrderTests.ReceiveOrder(form, 411)
-            form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
+            PollOrderQ(form)
             Assert.Matches("^Only \d seconds remaining to confirm order # " & number & "$", StatusBar(form))
-            Pump(4)
+            WaitFor(Function() False, 4)
             Assert.Equal("Timed Out", Text(form, "lblStatus"))
             Assert.Matches(number & "</OrderNumber>\s*<Status>TimeOut<", IO.File.ReadAllText(CommonTasks.GetStartupPathForDataFiles() & "OldOrderIndex.xml"))
         End Using
@@ -35,7 +31,7 @@ Public Class CountdownTests
             Config.TotalTimeOut = "2000"
             Config.AutoConfirm = "true"
             OrderTests.ReceiveOrder(form, 412, "61")
-            Pump(3)
+            WaitFor(Function() False, 3)
             Assert.Contains("setConfirmation" & vbTab & "OrderId=412" & vbTab & "ConfirmStatus=Success" & vbTab & "ConfirmationCode=61", StandIn.Log())
         End Using
     End Sub
@@ -46,7 +42,7 @@ Public Class CountdownTests
             For id = 413 To 415
                 OrderTests.ReceiveOrder(form, id)
             Next
-            form.GetType().GetMethod("PollOrderQ", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, Nothing)
+            PollOrderQ(form)
             Assert.Equal("2 more order(s) to confirm..", StatusBar(form))
         End Using
     End Sub

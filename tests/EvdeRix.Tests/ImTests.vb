@@ -8,16 +8,6 @@ Imports jabber.protocol.client
 ''' </summary>
 Public Class ImTests
 
-    ''' <summary>Pumps the window's messages, where the client's events arrive, until done or the deadline.</summary>
-    Private Shared Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean
-        Dim deadline = Now.AddSeconds(seconds)
-        Do Until done() OrElse Now > deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        Loop
-        Return done()
-    End Function
-
     ''' <summary>Starts the main window, then moves its client to a machine id never seen before.</summary>
     Private Shared Function Started(ByRef client As JabberClient) As EvdeRix.frmConfirmOrders
         Dim form = MainWindowTests.FirstRun()
@@ -63,7 +53,7 @@ Public Class ImTests
         Using form = Started(client)
             ' A top-level element of no known kind: prosody ends the stream.
             client.Write(client.Document.CreateElement("junk", "urn:evderix:test"))
-            Assert.True(WaitFor(Function() Text(Ctl(Of Control)(form, "UcStatusBar1"), "lblStatus").StartsWith("No Internet Connectivity!")))
+            Assert.True(WaitFor(Function() StatusBarText(form).StartsWith("No Internet Connectivity!")))
             Assert.False(client.IsAuthenticated)
             Handle(form, "tmrIMMsgStatus_Tick")
             Assert.True(WaitFor(Function() client.IsAuthenticated))

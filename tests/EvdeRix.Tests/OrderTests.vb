@@ -6,13 +6,17 @@ Public Class OrderTests
     Public Shared Function ReceiveOrder(ByVal form As EvdeRix.frmConfirmOrders, ByVal orderId As Integer, Optional ByVal code As String = "78") As String
         Dim number = "ETB_" & orderId
         StandIn.Send("feed?OrderId=" & orderId & "&OrderNumber=" & number & "&ConfirmationCode=" & code)
-        ' Orders left waiting by an earlier run come first: check until this one has arrived.
+        CheckOrdersUntil(form, number)
+        Return number
+    End Function
+
+    ''' <summary>Presses Check Orders until the order has come: orders left waiting by an earlier run come first, and each press takes one.</summary>
+    Public Shared Sub CheckOrdersUntil(ByVal form As EvdeRix.frmConfirmOrders, ByVal number As String)
         For tries = 1 To 10
             Handle(form, "btnChkOrders_Click")
             If File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")) Then Exit For
         Next
-        Return number
-    End Function
+    End Sub
 
     Private Shared Sub Press(ByVal form As EvdeRix.frmConfirmOrders, ByVal keys As String)
         For Each key In keys

@@ -26,20 +26,8 @@ Public Class PrintingTests
         Return ""
     End Function
 
-    ''' <summary>Presses Check Orders until the order has come: others' orders may wait before it, and each press takes one.</summary>
-    Private Shared Sub Receive(ByVal form As EvdeRix.frmConfirmOrders, ByVal number As String)
-        For i = 1 To 5
-            Handle(form, "btnChkOrders_Click")
-            If File.Exists(EvdeRix.FileIO.RetrieveFile(number, ".xml")) Then Exit For
-        Next
-    End Sub
-
     Private Shared Function Within(ByVal parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Within(c)))
-    End Function
-
-    Private Shared Function Status(ByVal form As EvdeRix.frmConfirmOrders) As String
-        Return Text(Ctl(Of Control)(form, "UcStatusBar1"), "lblStatus")
     End Function
 
     <Fact>
@@ -49,7 +37,7 @@ Public Class PrintingTests
             Config.SOUND_ON = "true"
             Dim since = Now
             StandIn.Send("feed?OrderId=601&OrderNumber=PRT_601")
-            Receive(form, "PRT_601")
+            OrderTests.CheckOrdersUntil(form, "PRT_601")
             Dim text = Printed(since, "PRT_601", "COPY")
             Dim pages = text.Split(ControlChars.FormFeed)
             Assert.Contains("PRT_601", pages(0))
@@ -93,15 +81,12 @@ Public Class PrintingTests
             Try
                 Run("cupsdisable", "PDF2")
                 Handle(form, "tmrPrinterStatus_Tick")
-                Dim limit = Now.AddSeconds(20)
-                Do Until EvdeRix.frmConfirmOrders.StatusStack.Contains("Printer Paused...") OrElse Now > limit
-                    Application.DoEvents()
-                Loop
+                WaitFor(Function() EvdeRix.frmConfirmOrders.StatusStack.Contains("Printer Paused..."))
             Finally
                 Run("cupsenable", "PDF2")
             End Try
             Handle(form, "tmrShowStatus_Tick")
-            Assert.Equal("Printer Paused...", Status(form))
+            Assert.Equal("Printer Paused...", StatusBarText(form))
         End Using
     End Sub
 
@@ -116,12 +101,12 @@ Public Class PrintingTests
             Try
                 Environment.SetEnvironmentVariable("WINSTUB_OFFLINE", "1")
                 Handle(form, "tmrInternetConn_Tick")
-                Assert.Equal("No Internet Connectivity! Online Orders will not be received!", Status(form))
+                Assert.Equal("No Internet Connectivity! Online Orders will not be received!", StatusBarText(form))
             Finally
                 Environment.SetEnvironmentVariable("WINSTUB_OFFLINE", Nothing)
             End Try
             Handle(form, "tmrInternetConn_Tick")
-            Assert.Equal("Waiting for orders...", Status(form))
+            Assert.Equal("Waiting for orders...", StatusBarText(form))
             Assert.NotEqual("", Printed(since, Config.RestaurantName, "Lost Internet Connection"))
             Assert.NotEqual("", Printed(since, Config.RestaurantName, "Restored Internet Connection"))
             Assert.Empty(dialogs.Texts)
@@ -149,7 +134,7 @@ Public Class PrintingTests
             Dim order = File.ReadAllText(Path.Combine(root, "stubs/StandInServer/data/SampleOrder.xml")).Replace("<Code>100</Code>", "<Code>200</Code>")
             Dim since = Now
             StandIn.Send("feed?OrderId=605&OrderNumber=PRT_605", order)
-            Receive(form, "PRT_605")
+            OrderTests.CheckOrdersUntil(form, "PRT_605")
             Assert.NotEqual("", Printed(since, "PRT_605", "~~ PRT 605 ~~", "California Roll"))
         End Using
         Config.ReceiptFormat = "HTML"

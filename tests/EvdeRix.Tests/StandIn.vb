@@ -64,6 +64,21 @@ Public Module FormDriver
         Return Ctl(Of Control)(form, name).Text
     End Function
 
+    ''' <summary>The main window's status bar text.</summary>
+    Public Function StatusBarText(ByVal form As Object) As String
+        Return Text(Ctl(Of Control)(form, "UcStatusBar1"), "lblStatus")
+    End Function
+
+    ''' <summary>Pumps the forms' messages, where timers and client events arrive, until done or the deadline.</summary>
+    Public Function WaitFor(ByVal done As Func(Of Boolean), Optional ByVal seconds As Double = 20) As Boolean
+        Dim deadline = Now.AddSeconds(seconds)
+        Do Until done() OrElse Now > deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return done()
+    End Function
+
     ''' <summary>
     ''' Answers every message box shown while the result is alive with the given button (the
     ''' first button when the box has no such one), and keeps the texts it answered.
