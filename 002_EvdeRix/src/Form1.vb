@@ -196,7 +196,9 @@ Partial Public Class Form1
                 _fileTitle = Path.Combine(Application.StartupPath, "PrinterApp.pdf")
 
                 Dim oDataSet As DataSet = New DataSet()
-                oDataSet.ReadXml(New StreamReader(_path).BaseStream)
+                Using _reader As New StreamReader(_path)
+                    oDataSet.ReadXml(_reader.BaseStream)
+                End Using
 
                 Dim _converter As New EvdeRix.XMLtoPDFConvert.ConverterService()
                 Dim _html As String = WelmeLia.Transform.GenerateHTML(Convert.ToString(ConfigurationManager.AppSettings("XSLFileURL")), oDataSet)
@@ -306,7 +308,7 @@ Partial Public Class Form1
             lblRestSer.Text = CStr(_drCurrentOrder("ServiceType"))
             Dim _cdt As Date = CDate(_drCurrentOrder("ServiceDateTime"))
             lblOrderDt.Text = CStr(_cdt.Date)
-            lblOrderTime.Text = _cdt.Hour.ToString & ":" & _cdt.Minute.ToString
+            lblOrderTime.Text = _cdt.Hour.ToString & ":" & _cdt.Minute.ToString("00")
             lblOrderAmt.Text = Format(CDec(_drCurrentOrder("OrderTotal")), "$###0.00")
             lblMOP.Text = CStr(_drCurrentOrder("ModeOfPayment"))
 
@@ -435,7 +437,7 @@ Partial Public Class Form1
                 'Mark current order timed out
                 timeOutOrder()
 
-                WaitUntilNextOrder()
+                _dr = WaitUntilNextOrder()
 
                 Return _dr
             Else
@@ -559,7 +561,7 @@ Partial Public Class Form1
             End If
 
             'Update the status in Order Queue
-            If (_status = "Warning") Then
+            If (_status = "Warning") AndAlso (Convert.ToString(dr("Status")) = "Warning") Then
                 ' A row already in Warning is checked again on every poll, so it either times out
                 ' or repeats its remaining-time message.
                 If (_millsecs <= 0) Then
@@ -759,6 +761,8 @@ Partial Public Class Form1
                 System.Diagnostics.Process.GetCurrentProcess.Kill()
             Catch ex As Exception
                 CommonClass.CreateErrorLog(ex)
+                Me.Dispose()
+                System.Diagnostics.Process.GetCurrentProcess.Kill()
             End Try
         End If
     End Sub
@@ -1111,8 +1115,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Counts processes with this name and executable path, and kills each match from the second
-    ''' one on. Process.GetProcesses gives no order, so the process killed may be this instance.
+    ''' Counts processes with this name and executable path. A second match means another instance
+    ''' is running, so this instance ends itself, whatever order Process.GetProcesses gives.
     ''' </summary>
     Private Sub IsAlreadyRunning()
         Dim counter As Integer = 1
@@ -1121,7 +1125,7 @@ Partial Public Class Form1
                 If (_process.MainModule.FileName = Application.ExecutablePath) Then
                     If counter > 1 Then
                         MessageBox.Show("Application is already running on this machine.", "EvdeRix", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        _process.Kill()
+                        Process.GetCurrentProcess.Kill()
                     Else
                         counter += 1
                     End If

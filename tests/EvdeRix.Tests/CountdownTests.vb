@@ -46,4 +46,15 @@ Public Class CountdownTests
             Assert.Equal("2 more order(s) to confirm..", StatusBar(form))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub OlderWindow_NextOrderPassesOverATimedOutOrder()
+        Using form = MainWindowTests.FirstRun(), older As New EvdeRix.Form1
+            OrderTests.ReceiveOrder(form, 416)
+            OrderTests.ReceiveOrder(form, 417)
+            CType(EvdeRix.OrderQ.OrderDataQ.Peek(), DataRow)("Status") = "TimedOut"
+            Dim shown = older.GetType().GetMethod("WaitUntilNextOrder", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(older, Nothing)
+            Assert.Same(EvdeRix.OrderQ.OrderDataQ.Peek(), shown)
+        End Using
+    End Sub
 End Class
