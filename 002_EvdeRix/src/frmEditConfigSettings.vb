@@ -33,6 +33,25 @@ Public Class frmEditConfigSettings
         oCfg = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
 
         If MessageBox.Show("Do you want to save changes ?", "Confirmation", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+            If txtTTO.Text.Trim <> "" Then
+                If IsNumeric(txtTTO.Text.Trim) = False Then
+                    MsgBox("Total Time Out should be numeric")
+                    Exit Sub
+                End If
+            End If
+            If txtWTO.Text.Trim <> "" Then
+                If IsNumeric(txtWTO.Text.Trim) = False Then
+                    MsgBox("Warning Time Out should be numeric")
+                    Exit Sub
+                End If
+            End If
+            If txtWTO.Text.Trim <> "" And txtTTO.Text.Trim <> "" Then
+                ' Checked only when both fields are filled; equal values are accepted.
+                If Val(txtWTO.Text.Trim) > Val(txtTTO.Text.Trim) Then
+                    MsgBox("Warning Time Out must be less than Total Time Out")
+                    Exit Sub
+                End If
+            End If
             ' A blank field keeps the current setting rather than clearing it.
             If txtUserId.Text.Trim <> "" Then
                 Config.UserId = txtUserId.Text.Trim
@@ -43,27 +62,8 @@ Public Class frmEditConfigSettings
             If txtMachineId.Text.Trim <> "" Then
                 Config.ClientMachineId = txtMachineId.Text.Trim
             End If
-            If txtTTO.Text.Trim <> "" Then
-                If IsNumeric(txtTTO.Text.Trim) = False Then
-                    MsgBox("Total Time Out should be numeric")
-                    Exit Sub
-                End If
-                Config.TotalTimeOut = ConvertToMilliSeconds(Val(txtTTO.Text))
-            End If
-            If txtWTO.Text.Trim <> "" Then
-                If IsNumeric(txtWTO.Text.Trim) = False Then
-                    MsgBox("Warning Time Out should be numeric")
-                    Exit Sub
-                End If
-                Config.WTO = ConvertToMilliSeconds(Val(txtWTO.Text))
-            End If
-            If txtWTO.Text.Trim <> "" And txtTTO.Text.Trim <> "" Then
-                ' Checked only when both fields are filled; equal values are accepted.
-                If Val(txtWTO.Text.Trim) > Val(txtTTO.Text.Trim) Then
-                    MsgBox("Warning Time Out must be less than Total Time Out")
-                    Exit Sub
-                End If
-            End If
+            If txtTTO.Text.Trim <> "" Then Config.TotalTimeOut = ConvertToMilliSeconds(Val(txtTTO.Text))
+            If txtWTO.Text.Trim <> "" Then Config.WTO = ConvertToMilliSeconds(Val(txtWTO.Text))
             Try
 
                 Config.SaveConfigSettings()

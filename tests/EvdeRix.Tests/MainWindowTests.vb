@@ -67,5 +67,15 @@ Public Class MainWindowTests
             ' Saving closes the dialog; a refused save leaves it open.
             Assert.True(settings.Visible)
         End Using
+        ' The older settings dialog refuses the same values and leaves the shared Config as it was.
+        Using settings As New EvdeRix.frmEditConfigSettings, dialogs = Answer(DialogResult.Yes)
+            settings.Show()
+            Dim warning = Config.WTO
+            Ctl(Of TextBox)(settings, "txtTTO").Text = "10"
+            Ctl(Of TextBox)(settings, "txtWTO").Text = "20"
+            Handle(settings, "btnSave_Click")
+            Assert.True(settings.Visible)
+            Assert.Equal(warning, Config.WTO)
+        End Using
     End Sub
 End Class
