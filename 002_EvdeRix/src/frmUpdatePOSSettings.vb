@@ -258,8 +258,8 @@ Public Class frmUpdatePOSSettings
             dsConfig.Tables.Add("MenuXmlVersionNumber")
             dsConfig.Tables("MenuXmlVersionNumber").Columns.Add("MenuXmlVersion", System.Type.GetType("System.String"))
             dsConfig.Tables("MenuXmlVersionNumber").Rows.Add()
-            ' MenuVersion holds the value read at form load, or "0" when no config file existed.
-            ' It does not see the increments made by btnCreateMenuxml_Click.
+            ' MenuVersion holds the value read at form load, or "0" when no config file existed,
+            ' or the version btnCreateMenuxml_Click last wrote.
             dsConfig.Tables("MenuXmlVersionNumber").Rows(0).Item("MenuXmlVersion") = MenuVersion
             dsConfig.Tables.Add("PriceIndicator")
             dsConfig.Tables("PriceIndicator").Columns.Add("CustomerPrice", System.Type.GetType("System.String"))
@@ -408,6 +408,7 @@ Public Class frmUpdatePOSSettings
                     dsConfig.Tables("MenuXmlVersionNumber").Rows(0).Item("MenuXmlVersion") = MenuXmlVersion.ToString
                     clsCC.EncryptTable(dsConfig)
                     dsConfig.WriteXml(clsCC.GetDataStartupPath & "CONFIG" & "\\" & "POSConfigSettings.xml")
+                    MenuVersion = MenuXmlVersion.ToString
                     ' Current menu files are moved to the backup folder first, so the new XML is
                     ' created into an emptied Current_Menu_XML folder.
                     objCF.MoveFiles(clsCC.GetStartupPathForPosData & "\\" & "Menu_XML_File\\Current_Menu_XML", clsCC.GetStartupPathForPosData & "\\" & "Menu_XML_File\\Back_Up_Old_Menu_XML")

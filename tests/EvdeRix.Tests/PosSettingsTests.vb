@@ -104,6 +104,7 @@ Public Class PosSettingsTests
         Save()
         Click("btnCreateMenuxml")
         Click("btnCreateMenuxml")
+        Save()
 
         Assert.Equal("Menu XML Created Successfully", Find(Of Label)("lblStatus").Text)
         Assert.Equal({"Menu_2.xml"}, Directory.GetFiles(PosData("Menu_XML_File/Current_Menu_XML")).Select(AddressOf Path.GetFileName))
