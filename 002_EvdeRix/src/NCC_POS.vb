@@ -433,7 +433,7 @@ Public Class NCC_POS
     End Function
 
     Private Function GetPOSOrderDetails(ByVal OrderId As String) As DataSet
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Ssl3
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim dsPOSOrder As New DataSet
         Dim strRequest As String = ""
         Dim retXML As String = ""
@@ -454,7 +454,7 @@ Public Class NCC_POS
     End Function
 
     Private Function GetPOSOrder_XML(ByVal OrderId As String) As String
-        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Ssl3
+        ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Dim strRequest As String = ""
         Dim retString As String = ""
         Dim strUrl As String
@@ -476,31 +476,34 @@ Public Class NCC_POS
         Try
             Dim serverIP As String = Config.ServerIP
             Dim port As String = Config.Port
-            Dim client As New TcpClient
-            client.Connect(serverIP, port)
-            Dim networkStream As NetworkStream = client.GetStream()
-            If networkStream.CanWrite And networkStream.CanRead Then
-                Dim bytesToSend As Byte() = ASCIIEncoding.ASCII.GetBytes(strMsg)
-                ' Send the message 
-                networkStream.Write(bytesToSend, 0, bytesToSend.Length)
-                ' Reads NetworkStream into a byte buffer.
-                Dim bytes(client.ReceiveBufferSize) As Byte
-                ' Read can return anything from 0 to numBytesToRead.
-                ' This method blocks until at least one byte is read.
-                networkStream.Read(bytes, 0, CInt(client.ReceiveBufferSize))
-                retString = System.Text.Encoding.ASCII.GetString(bytes)
-            Else
-                If Not networkStream.CanRead Then
-                    retString = "cannot read data from this stream"
-                    client.Close()
+            Using client As New TcpClient
+                client.Connect(serverIP, port)
+                Dim networkStream As NetworkStream = client.GetStream()
+                If networkStream.CanWrite And networkStream.CanRead Then
+                    Dim bytesToSend As Byte() = ASCIIEncoding.ASCII.GetBytes(strMsg)
+                    ' Send the message 
+                    networkStream.Write(bytesToSend, 0, bytesToSend.Length)
+                    ' Reads NetworkStream into a byte buffer.
+                    Dim bytes(client.ReceiveBufferSize) As Byte
+                    ' Read can return anything from 0 to numBytesToRead.
+                    ' This method blocks until at least one byte is read.
+                    networkStream.Read(bytes, 0, CInt(client.ReceiveBufferSize))
+                    retString = System.Text.Encoding.ASCII.GetString(bytes)
                 Else
-                    If Not networkStream.CanWrite Then
-                        retString = "cannot not write data to this stream"
+                    If Not networkStream.CanRead Then
+                        retString = "cannot read data from this stream"
                         client.Close()
+                    Else
+                        If Not networkStream.CanWrite Then
+                            retString = "cannot not write data to this stream"
+                            client.Close()
+                        End If
                     End If
                 End If
-            End If
+            End Using
         Catch ex As Exception
+            CommonClass.CreateErrorLog(ex)
+            Exit Sub
         End Try
         CommonClass.UpdateErrorLog("Response : " & retString)
     End Sub

@@ -211,6 +211,9 @@ Public Class PCLCMD_ConfirmOrder
         End Try
 
     End Function
+    Public Overrides Function processCommand(ByVal iOrderId As Long, ByVal sConfirmStatus As String) As String
+        Return processCommand(iOrderId, sConfirmStatus, "")
+    End Function
     ''' <summary>
     ''' Prepares XML based on data table consisting of command: confirmorder,security information, and information like OrderId, ConfirmStatus, ConfirmationCode
     ''' </summary>

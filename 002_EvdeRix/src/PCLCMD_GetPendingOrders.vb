@@ -179,7 +179,7 @@ Public Class PCLCMD_GetPendingOrders
         Try
             CommonClass.CreateNCCErrorLog("Log0 processCommand")
 
-            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             cmdXML = PrepareCommandXML()
             Try
                 'ignore when server is sending 100-Continue in response header. It Waits for client to send Request body.
@@ -198,7 +198,7 @@ Public Class PCLCMD_GetPendingOrders
                 Return ValidateClient(cmdResponseXML)
             End If
 
-            Dim encoding As ASCIIEncoding = New ASCIIEncoding()
+            Dim encoding As UTF8Encoding = New UTF8Encoding()
 
             Dim byteOrderContent() As Byte = encoding.GetBytes(cmdResponseXML)
             Dim memstream As MemoryStream = New MemoryStream(byteOrderContent)
@@ -354,14 +354,14 @@ Public Class PCLCMD_GetPendingOrders
 
         If Not IsNothing(stResponseXML) Then
 
-            Dim encoding As ASCIIEncoding = New ASCIIEncoding()
+            Dim encoding As UTF8Encoding = New UTF8Encoding()
 
             Dim byteOrderContent() As Byte = encoding.GetBytes(CStr(stResponseXML))
             Dim memstream As MemoryStream = New MemoryStream(byteOrderContent)
 
             dsOrderData.ReadXml(memstream)
 
-            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             If dsOrderData.Tables.Count > 0 Then
                 Select Case ClientType
                     Case "200"
@@ -391,7 +391,7 @@ Public Class PCLCMD_GetPendingOrders
         Try
 
             CommonClass.CreateNCCErrorLog("Log0 GetPdfHTML before 1 ")
-            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
+            System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
 
             Select Case PrinterTypeCode
                 Case "200"
@@ -596,6 +596,7 @@ Public Class PCLCMD_GetPendingOrders
             FileIO.SaveFileOnDisk(OrderNumber, ".xml", sXML)
         Catch ex As Exception
             CommonClass.CreateErrorLog(ex)
+            Throw
         End Try
     End Sub
 

@@ -20,7 +20,7 @@ Public Class PCLCMD_ReceivedOrder
 
         cmdResponseXML = WelmeLia.Transform.PostXML(Config.PostUrl.ToString(), sXML, "text/xml")
 
-        Return sXML
+        Return cmdResponseXML
 
     End Function
 

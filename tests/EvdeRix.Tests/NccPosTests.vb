@@ -32,6 +32,27 @@ Public Class NccPosTests
         Assert.Contains("Request : <?xml", errorLog)
         Assert.Contains("<LOGIN_CODE>" & Config.EmployeeId & "</LOGIN_CODE>", errorLog)
         Assert.Contains("Response : <?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf & "<RESPONSE><COMMAND>SUBMIT_ORDER</COMMAND><STATUS>OK</STATUS>", errorLog)
+        ' The terminal closes its side after answering; a connection the client kept open would wait in CLOSE-WAIT.
+        Using ss = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("ss", "-tnpH state close-wait dport = :" & Config.Port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.DoesNotContain("pid=" & Diagnostics.Process.GetCurrentProcess().Id & ",", ss.StandardOutput.ReadToEnd())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnreachableTerminal_IsLoggedAsAnErrorAndNotAsAResponse()
+        Using form = MainWindowTests.FirstRun()
+            Config.Port = "1" ' nothing listens there
+            OrderTests.ReceiveOrder(form, 910)
+        End Using
+        Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
+        For i As Integer = 1 To 120
+            If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For
+            Thread.Sleep(500)
+        Next
+
+        Dim errorLog As String = File.ReadAllText(CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "ErrorLog.txt")
+        Assert.Contains("SocketException", errorLog)
+        Assert.DoesNotContain("Response : ", errorLog)
     End Sub
 
 End Class

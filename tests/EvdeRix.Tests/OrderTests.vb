@@ -1,4 +1,5 @@
 Imports System.Xml
+Imports System.Xml.Linq
 
 Public Class OrderTests
 
@@ -83,5 +84,36 @@ Public Class OrderTests
             Handle(form, "btnConfirm_Click")
             Assert.Equal("No Order To Confirm", Text(form, "lblStatus"))
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub OrderWithoutAField_IsReportedAsAnErrorAndNotQueued()
+        Using form = MainWindowTests.FirstRun()
+            Dim root = AppDomain.CurrentDomain.BaseDirectory
+            Do Until Directory.Exists(Path.Combine(root, "stubs"))
+                root = Path.GetDirectoryName(root.TrimEnd("/"c))
+            Loop
+            Dim order = XDocument.Load(Path.Combine(root, "stubs/StandInServer/data/SampleOrder.xml"))
+            order.Root.Element("Order").Element("SendType").Remove()
+            Dim logged = StandIn.Log().Length
+            StandIn.Send("feed?OrderId=404&OrderNumber=ETB_404", order.ToString())
+            CheckOrdersUntil(form, "ETB_404")
+            Assert.Contains("OrderReceivedStatus" & vbTab & "OrderId=404" & vbTab & "NotifyStatus=Error" & vbTab, StandIn.Log().Substring(logged))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ConfirmWithOrderIdAndStatusOnly_PostsTheConfirmation()
+        StandIn.FreshConfig()
+        Dim logged = StandIn.Log().Length
+        Dim confirm As I_PCLCMD = New PCLCMD_ConfirmOrder()
+        confirm.processCommand(406, "Success")
+        Assert.Contains("setConfirmation" & vbTab & "OrderId=406" & vbTab & "ConfirmStatus=Success", StandIn.Log().Substring(logged))
+    End Sub
+
+    <Fact>
+    Public Sub ReceivedOrder_GivesBackTheServersAnswer()
+        StandIn.FreshConfig()
+        Assert.Contains("OrderReceivedStatus_Response", New PCLCMD_ReceivedOrder().processCommand(407, "Success"))
     End Sub
 End Class
