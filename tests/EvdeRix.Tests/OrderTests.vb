@@ -103,6 +103,15 @@ Public Class OrderTests
     End Sub
 
     <Fact>
+    Public Sub AccentedName_IsPrintedAsSent()
+        Using form = MainWindowTests.FirstRun()
+            StandIn.Send("feed?OrderId=405&OrderNumber=ETB_405&RestaurantName=" & Uri.EscapeDataString("Café Crème"))
+            CheckOrdersUntil(form, "ETB_405")
+            Assert.Contains("Café Crème", EvdeRix.frmConfirmOrders.strHTML)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ConfirmWithOrderIdAndStatusOnly_PostsTheConfirmation()
         StandIn.FreshConfig()
         Dim logged = StandIn.Log().Length
