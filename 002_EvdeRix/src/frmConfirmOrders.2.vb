@@ -96,7 +96,7 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     'Create xml
-    Public Sub addIMMessageXML()
+    Public Sub addIMMessageXML(Optional ByVal blnRebuild As Boolean = True)
         Try
 
             Dim dt As DataTable
@@ -133,13 +133,13 @@ Partial Public Class frmConfirmOrders
             MessageBox.Show("Application does not have write permission. Please enable write permission to c:/iM360 folder, its sub-folders and files.", "Permission Issue", MessageBoxButtons.OK)
         Catch ex As Exception
 
-            ' Only an empty or rootless file is rebuilt with the schema and the add retried. A
-            ' missing file or folder ends in the message box. The test relies on the exception's
-            ' message text.
-            If ex.Message.ToLower.Contains("root element is missing") = True Then
+            ' Only an empty or rootless file is rebuilt with the schema and the add retried, once:
+            ' a file that stays rootless, or a missing file or folder, ends in the message box. The
+            ' test relies on the exception's message text.
+            If blnRebuild AndAlso ex.Message.ToLower.Contains("root element is missing") = True Then
 
                 CreateIMMessageXML()
-                addIMMessageXML()
+                addIMMessageXML(False)
             Else
                 MessageBox.Show(ex.Message)
             End If

@@ -92,4 +92,18 @@ Public Class ImTests
             client.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Poll_AnEmptyLogThatCannotBeRebuiltIsReported()
+        StandIn.FreshConfig()
+        Dim log = CommonTasks.GetStartupPathForDataFiles() & "IMMESSAGES/IMmessages.xml"
+        Directory.CreateDirectory(Path.GetDirectoryName(log))
+        File.WriteAllText(log, "")
+        ' Another program keeps the empty log open for reading: it reads, but cannot be rewritten.
+        Using form As New EvdeRix.frmConfirmOrders(), dialogs = Answer(DialogResult.OK),
+              held As New FileStream(log, FileMode.Open, FileAccess.Read, FileShare.Read)
+            form.addIMMessageXML()
+            Assert.Contains(dialogs.Texts, Function(t) t.ToLower().Contains("root element is missing"))
+        End Using
+    End Sub
 End Class
