@@ -28,6 +28,9 @@ Partial Public Class frmConfirmOrders
         ' Setting XmlResolver to Nothing stops LoadXml from fetching any external DTD or entity
         ' that the incoming message names.
         xmlDoc.XmlResolver = Nothing
+        strIMOrderId = String.Empty
+        strIMBroadcast = String.Empty
+        strIMCommand = String.Empty
         Try
 
             xmlDoc.LoadXml(pstrXml)
@@ -35,7 +38,7 @@ Partial Public Class frmConfirmOrders
 
             ' Each lookup takes only the first match. If a node is absent, Item(0) is Nothing and
             ' the exception is swallowed. Fields already assigned keep the new values, while later
-            ' ones keep those of the previous message.
+            ' ones stay empty.
             Dim nodes As XmlNodeList = root.SelectNodes("/IMXmlds/IMXmlTable/OrderId")
             strIMOrderId = nodes.Item(0).InnerText
 

@@ -63,6 +63,7 @@ Partial Public Class frmConfirmOrders
                             zipArchiver.CloseArchive()
                         Catch e2 As ComponentAce.Compression.Archiver.ArchiverException
                             MessageBox.Show(String.Format("Message: {0} Error code: {1}", e2.Message, e2.ErrorCode))
+                            Exit Sub
                         End Try
 
 
@@ -123,7 +124,7 @@ Partial Public Class frmConfirmOrders
             jabberClient1.Port = 5223
             jabberClient1.SSL = True
 
-            AsyncSocket.UntrustedRootOK = True
+            AsyncSocket.UntrustedRootOK = False
 
             ' The handlers are added on the first call only: each AddHandler adds one more call per event.
             If jid Is Nothing Then
