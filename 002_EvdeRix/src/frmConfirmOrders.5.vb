@@ -350,7 +350,12 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Private Sub SetTimersInterval()
-        ReadConfig()
+        ' A config that Load could not read has been reported there already.
+        Try
+            ReadConfig()
+        Catch ex As Exception
+            CreateErrorLog(ex)
+        End Try
 
         ' Intervals are in milliseconds: printer status every 20 s, order queue every 15 s,
         ' pending orders every 29.5 s.

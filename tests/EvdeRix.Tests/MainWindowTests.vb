@@ -78,4 +78,15 @@ Public Class MainWindowTests
             Assert.Equal(warning, Config.WTO)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub SecondStart_WithAnUnreadableConfigReportsItAndOpens()
+        FirstRun().Dispose()
+        File.WriteAllText(CommonTasks.GetDataStartupPath() & "CONFIG/ConfigSettings.xml", "")
+        Using dialogs = Answer(DialogResult.OK), form As New EvdeRix.frmConfirmOrders
+            form.Show()
+            Assert.Contains(dialogs.Texts, Function(t) t.Contains("Exception occured in loading config settings XML file"))
+            Assert.True(form.Visible)
+        End Using
+    End Sub
 End Class
