@@ -215,7 +215,7 @@ Partial Public Class frmConfirmOrders
             UcStatusBar1.lblPrinterServer.Text = ""
         End If
         sURL = sURL & "NCC" & "/" & sVersion & "/ConfigSettings.xml"
-        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12 Or System.Net.SecurityProtocolType.Tls11 Or System.Net.SecurityProtocolType.Tls Or System.Net.SecurityProtocolType.Ssl3
+        System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
         Dim strUserAgent As String
         strUserAgent = System.Configuration.ConfigurationManager.AppSettings("DefaultUserAgentString")
         UpdateErrorLog(sURL)
