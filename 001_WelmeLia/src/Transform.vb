@@ -20,6 +20,7 @@ Public Class Transform
         Public RequestByteData As Byte()
         Public ResponseData As IO.Stream = Nothing
         Public RespState As HttpWebResponse = Nothing
+        Public Failure As Exception = Nothing
     End Class
     Public Enum WebContentType
         TEXT
@@ -27,8 +28,8 @@ Public Class Transform
         PDF
     End Enum
     ''' <summary>
-    ''' One event serves every asynchronous post in the process: asynOperation resets it and then
-    ''' blocks until the response callback sets it.
+    ''' One event serves every asynchronous post in the process: asynOperation takes a lock on it,
+    ''' so posts run one at a time, resets it and then blocks until the response callback sets it.
     ''' </summary>
     Private Shared allDone As New ManualResetEvent(False)
     ''' <summary>
@@ -282,8 +283,9 @@ Public Class Transform
 
     End Function
     Private Shared Function GetString(ByVal inStream As Stream) As String
-        Dim reader As New StreamReader(inStream)
-        Return reader.ReadToEnd()
+        Using reader As New StreamReader(inStream)
+            Return reader.ReadToEnd()
+        End Using
     End Function
 
 
@@ -357,18 +359,22 @@ Public Class Transform
         Return asynOperation(myRequest, requestObj)
     End Function
     Private Shared Function asynOperation(ByVal objReq As HttpWebRequest, ByVal requestObj As AsynRequest) As System.IO.Stream
-        ' Resetting first keeps a Set left over from an earlier call from releasing the wait
-        ' before this response arrives.
-        allDone.Reset()
-        ' The body is written in its own callback. The wait below depends only on the response
-        ' callback, which is the only place that sets allDone.
-        Dim GetRequestByteData As IAsyncResult = objReq.BeginGetRequestStream(New AsyncCallback(AddressOf CallBack_At_GetRequestByteData), requestObj)
-        objReq.BeginGetResponse(New AsyncCallback(AddressOf CallBack_At_GetResponse), requestObj)
-        allDone.WaitOne()
-        ' The response stream is returned open. The caller must read and close it; the string
-        ' overload reads it through GetString.
-        requestObj.ResponseData = requestObj.RespState.GetResponseStream()
-        Return requestObj.ResponseData
+        SyncLock allDone
+            ' Resetting first keeps a Set left over from an earlier call from releasing the wait
+            ' before this response arrives.
+            allDone.Reset()
+            ' The body is written in its own callback. The wait below depends only on the response
+            ' callback, which is the only place that sets allDone.
+            Dim GetRequestByteData As IAsyncResult = objReq.BeginGetRequestStream(New AsyncCallback(AddressOf CallBack_At_GetRequestByteData), requestObj)
+            objReq.BeginGetResponse(New AsyncCallback(AddressOf CallBack_At_GetResponse), requestObj)
+            allDone.WaitOne()
+            ' An error status or a failed connection is thrown here, to the caller.
+            If Not requestObj.Failure Is Nothing Then Throw requestObj.Failure
+            ' The response stream is returned open. The caller must read and close it; the string
+            ' overload reads and closes it through GetString.
+            requestObj.ResponseData = requestObj.RespState.GetResponseStream()
+            Return requestObj.ResponseData
+        End SyncLock
     End Function
     Private Shared Sub CallBack_At_GetRequestByteData(ByVal asyn As IAsyncResult)
         Dim req As AsynRequest = CType(asyn.AsyncState, AsynRequest)
@@ -381,10 +387,14 @@ Public Class Transform
     End Sub
     Private Shared Sub CallBack_At_GetResponse(ByVal asyn As IAsyncResult)
         Dim req As AsynRequest = CType(asyn.AsyncState, AsynRequest)
-        ' Keep the response and signal the waiting caller.
-        req.RespState = CType(req.RequestState.EndGetResponse(asyn), HttpWebResponse)
-        ' Set comes after RespState is stored, so the waiting thread never reads an empty
-        ' response.
+        ' Keep the response, or the failure, and signal the waiting caller.
+        Try
+            req.RespState = CType(req.RequestState.EndGetResponse(asyn), HttpWebResponse)
+        Catch ex As Exception
+            req.Failure = ex
+        End Try
+        ' Set comes after RespState or Failure is stored, so the waiting thread never reads an
+        ' empty response.
         allDone.Set()
     End Sub
     ''' <summary>
@@ -428,24 +438,24 @@ Public Class Transform
         Catch exc As Exception
             Throw exc
         End Try
-        ' GetBuffer returns the whole internal buffer, including unused bytes past Length. Those
-        ' trailing bytes are cut off below at the closing html tag.
-        Dim tempResult() As Byte = MemStream.GetBuffer()
-        ' ASCII decoding turns every byte above 127 into '?'. A three-byte UTF-8 byte order mark
-        ' therefore appears as "???", which is removed next.
-        Dim hh As String = System.Text.Encoding.ASCII.GetString(tempResult)
+        ' ToArray returns only the written bytes, without the unused part of the internal buffer.
+        Dim tempResult() As Byte = MemStream.ToArray()
+        ' Decoding with the encoding the writer used keeps every character. A byte order mark
+        ' becomes the character U+FEFF, which is removed next.
+        Dim hh As String = XslSetting.Encoding.GetString(tempResult)
         HTMLCode = hh
 
         ' ------------------------------------------------------------------
         ' Removing unncessary character and code from result html string
         ' ------------------------------------------------------------------
         Try
-            HTMLCode = HTMLCode.Replace("???", "")
+            HTMLCode = HTMLCode.Replace(ChrW(&HFEFF), "")
             Dim Counter As Integer
             Counter = HTMLCode.IndexOf("</html>")
-            ' For example, a closing tag at index 100 keeps characters 0 to 106. Any error in this
-            ' block is ignored, and the untrimmed text is returned.
-            HTMLCode = HTMLCode.Substring(0, Counter + 7) ' 7 is length of </html> string.
+            ' For example, a closing tag at index 100 keeps characters 0 to 106. Output without a
+            ' closing html tag, such as text or XML, is kept whole. Any error in this block is
+            ' ignored, and the untrimmed text is returned.
+            If Counter >= 0 Then HTMLCode = HTMLCode.Substring(0, Counter + 7) ' 7 is length of </html> string.
         Catch ex As Exception
 
         End Try

@@ -94,9 +94,9 @@ Public Class TransformTests
         Dim dt = ds.Tables.Add("Order")
         dt.Columns.Add("OrderNumber")
         dt.Columns.Add("Note")
-        dt.Rows.Add("ETB_923", "Chef's")
+        dt.Rows.Add("ETB_923", "Chef's café")
         Dim html = WelmeLia.Transform.GenerateHTML(xslFile, ds)
-        Assert.Contains("<body>ETB_923|Chef's</body>", html)
+        Assert.Contains("<body>ETB_923|Chef's café</body>", html)
         Assert.EndsWith("</html>", html)
     End Sub
 
@@ -104,5 +104,33 @@ Public Class TransformTests
     Public Sub GetMemoryStream_CopiesTheWholeStream()
         Dim copy = New WelmeLia.Transform().GetMemoryStream(New MemoryStream(New Byte() {1, 2, 3}))
         Assert.Equal(New Byte() {1, 2, 3}, copy.ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub AsyncPost_ThrowsWhenTheServerAnswersAnError()
+        Dim post = Threading.Tasks.Task.Run(Function() WelmeLia.Transform.AsyncPost("http://127.0.0.1:18080/no-such-path", "x"))
+        Dim failed = Assert.Throws(Of AggregateException)(Sub() post.Wait(TimeSpan.FromSeconds(30)))
+        Assert.Contains("404", failed.InnerException.Message)
+    End Sub
+
+    <Fact>
+    Public Sub AsyncPost_ReleasesEachConnectionForTheNext()
+        Dim posts = Threading.Tasks.Task.Run(Sub()
+                                                 For i = 1 To 3
+                                                     Assert.Contains("<", WelmeLia.Transform.AsyncPost("http://127.0.0.1:18080/xml/NCC/AsyncPost/ConfigSettings.xml", "x"))
+                                                 Next
+                                             End Sub)
+        Assert.True(posts.Wait(TimeSpan.FromSeconds(30)), "a later post waited for a connection")
+    End Sub
+
+    <Fact>
+    Public Sub GenerateHTML_KeepsOutputWithoutHtmlTagWhole()
+        Dim xslFile = Path.GetTempFileName()
+        File.WriteAllText(xslFile, "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'><xsl:output method='text'/>" &
+                          "<xsl:template match='/'>Order <xsl:value-of select='//OrderNumber'/></xsl:template></xsl:stylesheet>")
+        Dim ds As New DataSet("OrderXMLDS")
+        ds.Tables.Add("Order").Columns.Add("OrderNumber")
+        ds.Tables("Order").Rows.Add("ETB_923")
+        Assert.Equal("Order ETB_923", WelmeLia.Transform.GenerateHTML(xslFile, ds))
     End Sub
 End Class
