@@ -60,9 +60,9 @@ Public Class FileIO
                 If Not BinData Is Nothing Then
                     Directory.CreateDirectory(sMainFolderPath)
                     ' FileMode.Create overwrites any existing file for this order and extension.
-                    Dim fs As FileStream = New FileStream(strFilePath, FileMode.Create, FileAccess.Write)
-                    fs.Write(BinData, 0, BinData.Length)
-                    fs.Close()
+                    Using fs As FileStream = New FileStream(strFilePath, FileMode.Create, FileAccess.Write)
+                        fs.Write(BinData, 0, BinData.Length)
+                    End Using
                 End If
             End If
 
@@ -107,12 +107,12 @@ Public Class FileIO
                 strFilePath = sMainFolderPath.Trim() & "\" & sOrderNo.Trim() & sFileExtension.Trim()
 
                 'Save the file.
-                If sFileExtension = ".xml" Then
+                If sFileExtension.Trim().ToLower() = ".xml" Then
                     Directory.CreateDirectory(sMainFolderPath)
                     ' This constructor overwrites an existing file and writes UTF-8.
-                    Dim fs As StreamWriter = New StreamWriter(strFilePath)
-                    fs.Write(sXML)
-                    fs.Close()
+                    Using fs As StreamWriter = New StreamWriter(strFilePath)
+                        fs.Write(sXML)
+                    End Using
                 End If
 
             End If

@@ -138,6 +138,7 @@ Public Class frmUpdateSettings
             If txtDataFolder.Text.Trim = "" Then
                 MsgBox("Please specify the folder name to save files")
                 txtDataFolder.Focus()
+                Exit Sub
             Else
                 Config.FileSavePath = txtDataFolder.Text
             End If

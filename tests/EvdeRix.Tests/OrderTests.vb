@@ -125,4 +125,11 @@ Public Class OrderTests
         StandIn.FreshConfig()
         Assert.Contains("OrderReceivedStatus_Response", New PCLCMD_ReceivedOrder().processCommand(407, "Success"))
     End Sub
+
+    <Fact>
+    Public Sub SaveFileOnDisk_WritesXmlGivenInUpperCase()
+        StandIn.FreshConfig()
+        EvdeRix.FileIO.SaveFileOnDisk("ETB_404", ".XML", "<Order/>")
+        Assert.True(File.Exists(EvdeRix.FileIO.RetrieveFile("ETB_404", ".XML")))
+    End Sub
 End Class
