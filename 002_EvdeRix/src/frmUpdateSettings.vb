@@ -123,11 +123,12 @@ Public Class frmUpdateSettings
 
             If txtTTO.Text.Trim = "" Then
             Else
-                ' Exit Sub returns before SaveConfigSettings, so nothing is saved. Values already
-                ' assigned to Config above stay changed in memory.
+                ' Exit Sub returns before SaveConfigSettings, so nothing is saved. ReadConfig puts
+                ' back the saved values of those already assigned to Config above.
                 If Not IsNumeric(txtTTO.Text.Trim) Then
                     MsgBox("Total Time Out should be numeric")
                     txtTTO.Focus()
+                    ReadConfig()
                     Exit Sub
                 Else
                     ' Seconds are turned back into milliseconds. For example, 45 becomes 45000.
@@ -138,6 +139,7 @@ Public Class frmUpdateSettings
             If txtDataFolder.Text.Trim = "" Then
                 MsgBox("Please specify the folder name to save files")
                 txtDataFolder.Focus()
+                ReadConfig()
                 Exit Sub
             Else
                 Config.FileSavePath = txtDataFolder.Text
@@ -180,6 +182,7 @@ Public Class frmUpdateSettings
                 If Not IsNumeric(txtWTO.Text.Trim) Then
                     MsgBox("Warning Time Out should be numeric")
                     txtWTO.Focus()
+                    ReadConfig()
                     Exit Sub
                 Else
                     Config.WTO = ConvertToMilliSeconds(Val(txtWTO.Text))
@@ -187,10 +190,11 @@ Public Class frmUpdateSettings
             End If
 
             ' Both boxes are compared in seconds, after both have already been assigned to Config.
-            ' A failure here also returns before saving.
+            ' A failure here also puts back the saved values and returns before saving.
             If txtWTO.Text.Trim <> "" And txtTTO.Text.Trim <> "" Then
                 If Val(txtWTO.Text.Trim) > Val(txtTTO.Text.Trim) Then
                     MsgBox("Warning Time Out must be less than Total Time Out")
+                    ReadConfig()
                     Exit Sub
                 End If
             End If

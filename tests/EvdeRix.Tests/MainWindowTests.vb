@@ -60,12 +60,14 @@ Public Class MainWindowTests
         FirstRun().Dispose()
         Using settings As New EvdeRix.frmUpdateSettings, dialogs = Answer(DialogResult.Yes)
             settings.Show()
+            Dim warning = Config.WTO
             Ctl(Of TextBox)(settings, "txtTTO").Text = "100"
             Ctl(Of TextBox)(settings, "txtWTO").Text = "200"
             Handle(settings, "btnSave_Click")
             Assert.Contains(dialogs.Texts, Function(t) t.Contains("Warning Time Out must be less than Total Time Out"))
-            ' Saving closes the dialog; a refused save leaves it open.
+            ' Saving closes the dialog; a refused save leaves it open, and the shared Config as it was.
             Assert.True(settings.Visible)
+            Assert.Equal(warning, Config.WTO)
         End Using
         ' The older settings dialog refuses the same values and leaves the shared Config as it was.
         Using settings As New EvdeRix.frmEditConfigSettings, dialogs = Answer(DialogResult.Yes)
