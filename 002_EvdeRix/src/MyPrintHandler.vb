@@ -105,13 +105,12 @@ Public Class MyPrintHandler
 
     ''' <summary>
     ''' Parses the order XML and either previews it or prints it. copies is clamped to 1 through 3
-    ''' and is not used for preview. Any exception from parsing or printing is swallowed, so the
-    ''' caller sees no error.
+    ''' and is not used for preview. Any exception from parsing or printing reaches the caller.
     ''' </summary>
     Public Sub PrintReceipt(ByVal blnPreview As Boolean, ByVal xmlorder As String, ByVal copies As Integer)
         Try
             'Convert XmlOrder to DataSet.
-            Dim encoding As New System.Text.ASCIIEncoding()
+            Dim encoding As New System.Text.UTF8Encoding()
             Dim byteArray() As Byte
             byteArray = encoding.GetBytes(xmlorder)
             Dim memstream As New System.IO.MemoryStream(byteArray)
@@ -125,6 +124,8 @@ Public Class MyPrintHandler
                 copiestoshow = 3
             End If
 
+            ' A fresh DataSet each time, so an earlier order on this handler does not print again.
+            ds = New DataSet
             ds.ReadXml(memstream)
             ' More than 500 rows in the first table makes Print ask for confirmation.
             LineThreshold = 500
@@ -148,7 +149,7 @@ Public Class MyPrintHandler
             End If
 
         Catch ex As Exception
-
+            Throw New Exception("Unable to print receipt.", ex)
         End Try
 
     End Sub
@@ -196,7 +197,7 @@ Public Class MyPrintHandler
         'Here we actually call the Print Preview process.
         Try
             If myDataSetToPrint Is Nothing Then Exit Sub
-            If myTableIndex > myDataSetToPrint.Tables.Count Then Exit Sub
+            If myTableIndex >= myDataSetToPrint.Tables.Count Then Exit Sub
 
             If myDataSetToPrint.Tables(myTableIndex).Rows.Count = 0 Then Exit Sub
 
@@ -209,9 +210,10 @@ Public Class MyPrintHandler
             Dim thePrintPreview As New PrintPreviewDialog()
             thePrintPreview.Document = myDocumentToPrint
             thePrintPreview.Size = New System.Drawing.Size(600, 500)
-            thePrintPreview.Top = (Screen.PrimaryScreen.Bounds.Height - 600) \ 2
-            thePrintPreview.Left = (Screen.PrimaryScreen.Bounds.Width - 400) \ 2
+            thePrintPreview.Top = (Screen.PrimaryScreen.Bounds.Height - 500) \ 2
+            thePrintPreview.Left = (Screen.PrimaryScreen.Bounds.Width - 600) \ 2
             thePrintPreview.ShowDialog()
+            thePrintPreview.Dispose()
         Catch ex As Exception
             Throw New Exception("Unable to preview report.", ex)
         End Try
@@ -223,7 +225,7 @@ Public Class MyPrintHandler
 
         Try
             If myDataSetToPrint Is Nothing Then Exit Sub
-            If myTableIndex > myDataSetToPrint.Tables.Count Then Exit Sub
+            If myTableIndex >= myDataSetToPrint.Tables.Count Then Exit Sub
 
             If myDataSetToPrint.Tables(myTableIndex).Rows.Count = 0 Then Exit Sub
 
@@ -260,19 +262,27 @@ Public Class MyPrintHandler
     ''' <summary>
     ''' Pagination state for the receipt. Every PrintPage call redraws the receipt from its first
     ''' unit. CurrentUnit counts the units reached on this page, and LastUnitPrinted counts the
-    ''' units already drawn on earlier pages. Print resets these before each copy.
+    ''' units already drawn on earlier pages. FirstUnitOnPage is the first unit this page draws.
+    ''' Each print job starts again from the first unit, also a preview or a print from it.
     ''' </summary>
     Dim LastUnitPrinted As Integer = 0
     Dim CurrentUnit As Integer
     Dim NeedMorePages As Boolean
+    Dim FirstUnitOnPage As Integer
     Dim BottomMargin As Integer
     Dim TopMargin As Integer
     Dim ReceiptLength As Integer
+
+    Private Sub StartReceipt(ByVal sender As Object, ByVal e As PrintEventArgs) Handles myDocumentToPrint.BeginPrint
+        LastUnitPrinted = 0
+    End Sub
+
     ''' <summary>
     ''' Draws one text line as a numbered unit. Units already printed on an earlier page are counted
     ''' but not drawn, and they do not move yPos, so the first new unit lands at the top of the next
     ''' page. Once a unit does not fit, NeedMorePages stays True and every later unit on this page
-    ''' is ignored.
+    ''' is ignored. The first unit of a page is drawn even when it does not fit, as no page would
+    ''' hold it.
     ''' </summary>
     Private Sub PrintAUnit(ByRef ev As PrintPageEventArgs, ByRef str As String, ByRef fnt As Font,
                            ByRef brsh As SolidBrush, ByRef xPos As Single, ByRef yPos As Single,
@@ -280,7 +290,7 @@ Public Class MyPrintHandler
         If NeedMorePages Then Exit Sub
 
         'If yPosition + height is greater than bottom margin we need another page
-        If yPos + fnt.GetHeight(ev.Graphics) + BottomMargin > ReceiptLength Then
+        If yPos + fnt.GetHeight(ev.Graphics) + BottomMargin > ReceiptLength And CurrentUnit > FirstUnitOnPage Then
             NeedMorePages = True
             Exit Sub
         End If
@@ -312,7 +322,7 @@ Public Class MyPrintHandler
         If NeedMorePages Then Exit Sub
 
         '   Look to see if we need another page
-        If rect.Bottom + BottomMargin > ReceiptLength Then
+        If rect.Bottom + BottomMargin > ReceiptLength And CurrentUnit > FirstUnitOnPage Then
             NeedMorePages = True
             Exit Sub
         End If
@@ -343,7 +353,7 @@ Public Class MyPrintHandler
         If NeedMorePages Then Exit Sub
 
         '   Look to see if we need another page
-        If yPos + yStep + BottomMargin > ReceiptLength Then
+        If yPos + yStep + BottomMargin > ReceiptLength And CurrentUnit > FirstUnitOnPage Then
             NeedMorePages = True
             Exit Sub
         End If
@@ -375,7 +385,6 @@ Public Class MyPrintHandler
         Dim strct, mystr As String
         Dim xpos, ypos As Single
         Dim ystep As Single = myDrawFont12.GetHeight(ev.Graphics)
-        xpos = LeftMargin
         ' Drawing starts at the top margin of the page settings, not at the configured TopMargin.
         ypos = ev.MarginBounds.Top
         Dim lineoffset As Integer = myLinesPrintedSoFar
@@ -391,8 +400,7 @@ Public Class MyPrintHandler
         Dim idxModifier As Integer = -1
         Dim idxcontrolMsg As Integer = -1
         Dim MyDataSet As DataSet = myDataSetToPrint
-        ' Any exception below ends drawing for this page. What was already drawn stays, and the
-        ' page count still follows NeedMorePages.
+        ' Any exception below ends the print job and reaches the caller.
         Try
             Dim WidthofQty, WidthofItem, WidthofAmt, DueAmt, RecWidth As Integer
             Dim ItemXCordinate As Integer
@@ -411,6 +419,7 @@ Public Class MyPrintHandler
             NumOfItemChars = Int32.Parse(Config.ItemChars)
 
             LeftMargin = Int32.Parse(Config.LeftMargin)
+            xpos = LeftMargin
             RightMargin = Int32.Parse(Config.RightMargin)
             ' Fonts are rebuilt only when the configured font name changes, and the old ones are
             ' disposed before they are replaced.
@@ -448,6 +457,7 @@ Public Class MyPrintHandler
             ' unit drawn on the previous one.
             NeedMorePages = False
             CurrentUnit = 0
+            FirstUnitOnPage = LastUnitPrinted
 
             Dim rownum As Integer
             ' Tables are found by name, so their order in the XML does not matter. A missing Order
@@ -812,6 +822,7 @@ Public Class MyPrintHandler
                 If r.Table.Columns.Contains("NameOfThePerson") Then
                     If Not r.Item("NameOfThePerson").ToString = "" Then
                         mystr = Config.NameOfThePerson & "*" & r.Item("NameOfThePerson").ToString & "*"
+                        rowheight = ystep * Math.Ceiling(mystr.Length / NumOfAddOnChars)
                         PrintABoxUnit(ev, mystr, myDrawFontBold12, myDrawBrush, New RectangleF(xpos, ypos, RightMargin, rowheight), ypos, rowheight)
                     End If
                 End If
@@ -820,8 +831,7 @@ Public Class MyPrintHandler
             Next
 
             '   insert subtotal etc. 
-            myTableIndex = 3
-            r = myDataSetToPrint.Tables(myTableIndex).Rows(0)
+            r = myDataSetToPrint.Tables(idxOrder).Rows(0)
             mystr = Config.LineAboveSubTotal
             PrintAUnit(ev, mystr, myDrawFont12, myDrawBrush, xpos, ypos, ystep)
             r = myDataSetToPrint.Tables(idxOrder).Rows(0)
@@ -1121,10 +1131,9 @@ Public Class MyPrintHandler
             PrintAUnit(ev, mystr, myDrawFont12, myDrawBrush, xpos, ypos, ystep)
 
         Catch ex As Exception
-
+            Throw
         End Try
-        ' Decides whether another page follows. After an exception above, NeedMorePages keeps the
-        ' value it had when the exception occurred.
+        ' Decides whether another page follows.
         ev.HasMorePages = NeedMorePages
         r = Nothing
     End Sub

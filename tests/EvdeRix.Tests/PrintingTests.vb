@@ -139,4 +139,61 @@ Public Class PrintingTests
         End Using
         Config.ReceiptFormat = "HTML"
     End Sub
+
+    ''' <summary>A three-table order: no add-on or modifier tables.</summary>
+    Private Const PlainOrder As String = "<OrderXMLDS><Order><OrderNumber>PRT_607B</OrderNumber><PreTaxAmt>9.75</PreTaxAmt><TaxAmt>0.80</TaxAmt><TotalAmt>10.55</TotalAmt>" &
+        "<PaymentType>$$</PaymentType><PaymentName>Cash</PaymentName><OrderItem><OrderItemId>1</OrderItemId><MenuItemName>Miso Soup</MenuItemName>" &
+        "<OrderQty>1</OrderQty><Amt>9.75</Amt></OrderItem></Order><EvdeRixType><Code>200</Code></EvdeRixType></OrderXMLDS>"
+
+    <Fact>
+    Public Sub TextReceipt_SameHandlerPrintsEachOrderWhole()
+        StandIn.FreshConfig()
+        Config.DefaultPrinter = "PDF"
+        Dim handler As New MyPrintHandler()
+        Dim since = Now
+        handler.PrintReceipt(False, PlainOrder.Replace("PRT_607B", "PRT_607A").Replace("</OrderItem>", "<MenuAddOnOption><OrderItemId>1</OrderItemId><AddOnOptionName>Tofu</AddOnOptionName></MenuAddOnOption></OrderItem>"), 1)
+        Assert.NotEqual("", Printed(since, "PRT_607A", "$10.55"))
+        since = Now
+        handler.PrintReceipt(False, PlainOrder, 1)
+        Assert.NotEqual("", Printed(since, "PRT_607B", "Miso Soup", "Sub Total", "$10.55"))
+        ' What the preview window's Print button does: print the document again.
+        since = Now
+        Ctl(Of Drawing.Printing.PrintDocument)(handler, "myDocumentToPrint").Print()
+        Assert.NotEqual("", Printed(since, "PRT_607B", "Miso Soup", "Sub Total", "$10.55"))
+    End Sub
+
+    ''' <summary>Counts a print job's pages on a bitmap, and cancels the job at the twentieth.</summary>
+    Private Class PageCounter
+        Inherits Drawing.Printing.PrintController
+        Public Pages As Integer
+        Private ReadOnly page As New Drawing.Bitmap(850, 1100)
+
+        Public Overrides Function OnStartPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs) As Drawing.Graphics
+            Return Drawing.Graphics.FromImage(page)
+        End Function
+
+        Public Overrides Sub OnEndPage(ByVal document As Drawing.Printing.PrintDocument, ByVal e As Drawing.Printing.PrintPageEventArgs)
+            e.Graphics.Dispose()
+            Pages += 1
+            e.Cancel = Pages = 20
+        End Sub
+    End Class
+
+    <Fact>
+    Public Sub TextReceipt_LongInstructionsEndAndAMissingTotalIsReported()
+        StandIn.FreshConfig()
+        Config.DefaultPrinter = "PDF"
+        Dim length = Config.ReceiptLength
+        Config.ReceiptLength = "4"
+        Try
+            Dim handler As New MyPrintHandler()
+            Dim counter As New PageCounter()
+            Ctl(Of Drawing.Printing.PrintDocument)(handler, "myDocumentToPrint").PrintController = counter
+            handler.PrintReceipt(False, PlainOrder.Replace("</PaymentName>", "</PaymentName><SpecialInstructions>" & String.Concat(Enumerable.Repeat("Ring the bell twice. ", 60)) & "</SpecialInstructions>"), 1)
+            Assert.InRange(counter.Pages, 2, 19)
+            Assert.ThrowsAny(Of Exception)(Sub() handler.PrintReceipt(False, PlainOrder.Replace("<TotalAmt>10.55</TotalAmt>", ""), 1))
+        Finally
+            Config.ReceiptLength = length
+        End Try
+    End Sub
 End Class
