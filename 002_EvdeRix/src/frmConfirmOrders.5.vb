@@ -764,11 +764,11 @@ Partial Public Class frmConfirmOrders
                     End If
                 End If
                 If Config.PrintWOConnectivity = "true" And Me.blnPrintWOConnectivity Then
+                    Me.blnPrintWOConnectivity = False
                     Dim clsPrintSRV As MyPrintHandler = New MyPrintHandler()
                     Dim strPrintMsg As String
                     strPrintMsg = "<OrderXMLDS>" & "   <nonOrderMessage>" & "    <Line1>" & Config.RestaurantName.ToString() & "</Line1> " & "<Line2>" & DateTime.Now & "</Line2> " & "<Format2>16Bold</Format2> " & " <Line3>Lost Internet Connection</Line3> " & "<Line4>--------------------------------</Line4>" & "<Action1>ABORT</Action1> " & " </nonOrderMessage>" & "</OrderXMLDS>"
                     clsPrintSRV.PrintReceipt(False, strPrintMsg, 1)
-                    Me.blnPrintWOConnectivity = False
                 End If
 
 
