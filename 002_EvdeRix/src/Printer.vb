@@ -39,14 +39,19 @@ Private Shared Function WriteProfileString( _
     ''' <summary>
     ''' Holds the Windows default printer between PrintHtmlString and its DocumentCompleted handler.
     ''' </summary>
-    Private strOldPrinter As String = ""
-    Private IERegKey As RegistryKey
+    Private Shared strOldPrinter As String = ""
+    Private Shared IERegKey As RegistryKey
     Private IEPrintBG As RegistryKey
 
     ''' <summary>
     ''' Page-setup values saved by PrintHtmlString and written back by PrintHTML.
     ''' </summary>
-    Private hdr, ftr, bMrgn, lMrgn, tMrgn, rMrgn, pBckgrnd As String
+    Private Shared hdr, ftr, bMrgn, lMrgn, tMrgn, rMrgn, pBckgrnd As String
+    ''' <summary>
+    ''' HTML prints whose DocumentCompleted handler has not run yet. Only the first saves the
+    ''' default printer and page setup, and only the last puts them back.
+    ''' </summary>
+    Private Shared pendingPrints As Integer
     Private printFont As System.Drawing.Font
     Private streamToPrint As StreamReader
 
@@ -85,10 +90,10 @@ Private Shared Function WriteProfileString( _
                         Case "1", "1025" 'Printer Paused
                             strStatus = "Printer Paused..."
 
-                        Case "2" 'Printer Deleting
+                        Case "3" 'Printer Deleting
                             strStatus = "Pending Deletion..."
 
-                        Case "3" 'Printer Error
+                        Case "2" 'Printer Error
                             strStatus = "Printer Error..."
 
                         Case "4" 'Printer Paper Jam
@@ -250,8 +255,9 @@ Private Shared Function WriteProfileString( _
         If Config.DefaultPrinter Is Nothing Then
             Try
                 Dim prtDialog As System.Windows.Forms.PrintDialog = New System.Windows.Forms.PrintDialog()
-                prtDialog.ShowDialog()
-                boolResult = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
+                If prtDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                    boolResult = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
+                End If
             Catch ex As Exception
                 boolResult = False
                 CreateErrorLog(ex)
@@ -319,7 +325,7 @@ Private Shared Function WriteProfileString( _
         ' ASCII encoding turns every non-ASCII character into "?".
         objByteArr = New System.Text.ASCIIEncoding().GetBytes(strHTML)
         If Not IsNothing(objByteArr) Then
-            objStream = New FileStream(strFilePath, FileMode.OpenOrCreate, FileAccess.ReadWrite)
+            objStream = New FileStream(strFilePath, FileMode.Create, FileAccess.ReadWrite)
 
             'Write file into disk from stream
             objStream.Write(objByteArr, 0, objByteArr.Length)
@@ -329,12 +335,11 @@ Private Shared Function WriteProfileString( _
 
         If System.IO.File.Exists(strFilePath) Then
             Try
-                Dim objDoc As System.Drawing.Printing.PrintDocument = New System.Drawing.Printing.PrintDocument()
-                objDoc.DocumentName = strFilePath
-                objDoc.PrinterSettings.PrinterName = Config.DefaultPrinter
-                objDoc.Print()
+                ' The page is rendered by PrintHtmlString, which prints on the station printer.
+                Dim objDoc As New Printer()
+                objDoc.PrintHtmlString(File.ReadAllText(strFilePath), "0.750000")
 
-                ' The temporary file is deleted only when Print returns without error.
+                ' The temporary file is deleted only when PrintHtmlString returns without error.
                 System.IO.File.Delete(strFilePath)
             Catch ex As Exception
                 CreateErrorLog(ex)
@@ -353,8 +358,9 @@ Private Shared Function WriteProfileString( _
                 If Config.DefaultPrinter Is Nothing Then
                     Try
                         Dim prtDialog As System.Windows.Forms.PrintDialog = New System.Windows.Forms.PrintDialog()
-                        prtDialog.ShowDialog()
-                        bolResult = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
+                        If prtDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+                            bolResult = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
+                        End If
                     Catch ex As Exception
                         bolResult = False
                         CreateErrorLog(ex)
@@ -369,6 +375,7 @@ Private Shared Function WriteProfileString( _
                     pd.PrinterSettings.PrinterName = Config.DefaultPrinter
                     AddHandler pd.PrintPage, AddressOf pd_PrintPage
                     pd.Print()
+                    printFont.Dispose()
                 End If
             Catch ex As Exception
                 CreateErrorLog(ex)
@@ -437,13 +444,15 @@ Private Shared Function WriteProfileString( _
 
         ' WebBrowser.Print sends to the Windows default printer, so the current default is saved
         ' and the station printer is made the default. PrintHTML switches it back after printing.
-        strOldPrinter = GetWindowsDefaultPrinter()
+        If pendingPrints = 0 Then strOldPrinter = GetWindowsDefaultPrinter()
         ChangeWindowsPrinter(Config.DefaultPrinter)
         Try
             Dim objDoc As New WebBrowser()
             IERegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
 
-            If IERegKey IsNot Nothing Then
+            If pendingPrints > 0 Then
+                ' An earlier print has not finished, so its saved values are the ones to restore.
+            ElseIf IERegKey IsNot Nothing Then
                 ' A missing value comes back as 0 and is stored as "0", so it is restored as "0",
                 ' not removed.
                 hdr = IERegKey.GetValue("header", 0)
@@ -478,31 +487,38 @@ Private Shared Function WriteProfileString( _
             ' Loading is asynchronous, so printing, the page-setup restore and the printer
             ' switch-back all happen in the DocumentCompleted handler, not here.
             AddHandler objDoc.DocumentCompleted, AddressOf PrintHTML
+            pendingPrints += 1
             objDoc.DocumentText = strHTML
         Catch ex As Exception
+            If pendingPrints = 0 Then ChangeWindowsPrinter(strOldPrinter)
             Throw ex
         End Try
     End Sub
 
     Private Sub PrintHTML(ByVal sender As Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
         Dim objDoc As WebBrowser = CType(sender, WebBrowser)
+        pendingPrints -= 1
         Try
             objDoc.Print()
 
-            IERegKey.SetValue("header", hdr)
-            IERegKey.SetValue("footer", ftr)
-            IERegKey.SetValue("margin_left", lMrgn)
-            IERegKey.SetValue("margin_right", rMrgn)
-            IERegKey.SetValue("margin_top", tMrgn)
-            IERegKey.SetValue("margin_bottom", bMrgn)
+            If pendingPrints = 0 Then
+                IERegKey.SetValue("header", hdr)
+                IERegKey.SetValue("footer", ftr)
+                IERegKey.SetValue("margin_left", lMrgn)
+                IERegKey.SetValue("margin_right", rMrgn)
+                IERegKey.SetValue("margin_top", tMrgn)
+                IERegKey.SetValue("margin_bottom", bMrgn)
+            End If
             objDoc.Dispose()
         Catch ex As Exception
             Throw ex
         Finally
             ' This runs in Finally so the old default comes back even if Print or the restore
             ' throws. Clearing strOldPrinter stops a later call from reusing it.
-            ChangeWindowsPrinter(strOldPrinter)
-            strOldPrinter = ""
+            If pendingPrints = 0 Then
+                ChangeWindowsPrinter(strOldPrinter)
+                strOldPrinter = ""
+            End If
         End Try
     End Sub
 
@@ -530,6 +546,7 @@ ByVal PrinterPort As String)
             Dim myValue As String = PrinterName & "," & _
              DriverName & "," & PrinterPort
             WriteProfileString("windows", "Device", myValue)
+            SendMessage(HWND_BROADCAST, WM_WININICHANGE, 0, "windows")
         Catch ex As Exception
             Throw ex
         End Try
