@@ -289,8 +289,8 @@ Partial Public Class frmConfirmOrders
 
                 ' numOfCopies counts the PrintHTML completions still to come. PrintHTML takes one
                 ' off each time, and the page setup and default printer are put back only when it
-                ' falls below 1.
-                numOfCopies = CInt(Config.NumOfCopies)
+                ' falls below 1. At most three copies are made below, as the settings screen allows.
+                numOfCopies = Math.Min(CInt(Config.NumOfCopies), 3)
 
                 Dim indexHTML As Integer
                 Dim intStringCount As Integer
@@ -341,9 +341,9 @@ Partial Public Class frmConfirmOrders
         Dim webBrowser As WebBrowser = CType(sender, WebBrowser)
 
         Dim prtr As Printer = New Printer
-        ' The default printer name is read only once, here. When it differs from
-        ' Config.DefaultPrinter, all three passes call ChangeWindowsPrinter with a 1-second sleep
-        ' each, and printing then happens after the loop.
+        ' The default printer name is read here and again after each change. While it differs
+        ' from Config.DefaultPrinter, a pass calls ChangeWindowsPrinter after a 1-second sleep;
+        ' after three such passes printing happens after the loop.
         Dim strWindowsDefaultPrinter As String = Printer.GetWindowsDefaultPrinter()
         Dim i As Integer = 0
         Dim blnChangedDefaultPrinter As Boolean = False
@@ -354,6 +354,7 @@ Partial Public Class frmConfirmOrders
                 If strWindowsDefaultPrinter <> Config.DefaultPrinter Then
                     System.Threading.Thread.Sleep(1000)
                     prtr.ChangeWindowsPrinter(Config.DefaultPrinter)
+                    strWindowsDefaultPrinter = Printer.GetWindowsDefaultPrinter()
                 Else
                     webBrowser.Print()
                     blnChangedDefaultPrinter = True
@@ -367,8 +368,8 @@ Partial Public Class frmConfirmOrders
             End If
 
             ' This shows the form's default instance modally, so the browser is disposed only
-            ' after that dialog closes.
-            frmPrintingMessage.ShowDialog() 'call the form by reference. Dont create a new instance of the form
+            ' after that dialog closes. A copy that completes while it is already showing skips it.
+            If Not frmPrintingMessage.Visible Then frmPrintingMessage.ShowDialog() 'call the form by reference. Dont create a new instance of the form
             webBrowser.Dispose()
         Catch ex As Exception
             ' The Finally block still runs on this rethrow, so a failed print also counts toward
@@ -565,7 +566,7 @@ Partial Public Class frmConfirmOrders
                 If dr("Status") = PCL_EnumData.eStatus.TimedOut.ToString() Then
                     ClearLabels()
                     timeOutOrder()
-                    WaitUntilNextOrder()
+                    dr = WaitUntilNextOrder()
 
                     Return dr
                 End If
