@@ -132,4 +132,19 @@ Public Class OrderTests
         EvdeRix.FileIO.SaveFileOnDisk("ETB_404", ".XML", "<Order/>")
         Assert.True(File.Exists(EvdeRix.FileIO.RetrieveFile("ETB_404", ".XML")))
     End Sub
+
+    <Fact>
+    Public Sub TimedOutNextOrder_IsPassedOver()
+        Using form = MainWindowTests.FirstRun()
+            Ctl(Of Timer)(form, "tmrPollOrderQ").Stop()
+            ReceiveOrder(form, 431, "45")
+            Dim timedOut = ReceiveOrder(form, 432)
+            Dim number = ReceiveOrder(form, 433)
+            ' What the queue poll sets on an order whose time has run out.
+            EvdeRix.OrderQ.OrderDataQ.Cast(Of DataRow)().Single(Function(r) r("OrderNumber") = timedOut)("Status") = "TimedOut"
+            Press(form, "45")
+            Handle(form, "btnConfirm_Click")
+            Assert.Equal(number, Text(form, "lblOrderNo"))
+        End Using
+    End Sub
 End Class

@@ -196,4 +196,52 @@ Public Class PrintingTests
             Config.ReceiptLength = length
         End Try
     End Sub
+
+    <Fact>
+    Public Sub WebPage_PrintsItsText()
+        Using form = MainWindowTests.FirstRun()
+            Dim since = Now
+            Printer.PrintWebPage("<html><body><p>Web page PRT 607</p></body></html>")
+            Assert.NotEqual("", Printed(since, "Web page PRT 607"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SecondHtmlPrintBeforeTheFirstIsDone_GivesTheDefaultPrinterAndPageSetupBack()
+        Using form = MainWindowTests.FirstRun()
+            Dim setup = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+            setup.SetValue("margin_top", "0.750000")
+            Config.DefaultPrinter = "PDF"
+            Run("lpadmin", "-d PDF2")
+            Try
+                Dim since = Now
+                Dim first As New Printer, second As New Printer
+                first.PrintHtmlString("<html><body>PRT 608</body></html>", "0.10")
+                second.PrintHtmlString("<html><body>PRT 609</body></html>", "0.10")
+                Assert.NotEqual("", Printed(since, "PRT 609"))
+                WaitFor(Function() Printer.GetWindowsDefaultPrinter() = "PDF2", 5)
+                Assert.Equal("PDF2", Printer.GetWindowsDefaultPrinter())
+                Assert.Equal("0.750000", setup.GetValue("margin_top"))
+            Finally
+                Run("lpadmin", "-d PDF")
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FourCopies_PutThePageSetupBack()
+        Using form = MainWindowTests.FirstRun()
+            Dim setup = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+            setup.SetValue("margin_top", "0.750000")
+            Config.NumOfCopies = "4"
+            Ctl(Of Timer)(form, "tmrGetPendingOrder").Stop()
+            Dim since = Now
+            StandIn.Send("feed?OrderId=610&OrderNumber=PRT_610")
+            Dim poll = Ctl(Of ComponentModel.BackgroundWorker)(form, "bgwGetPendingOrder")
+            WaitFor(Function() Not poll.IsBusy)
+            poll.RunWorkerAsync()
+            Assert.NotEqual("", Printed(since, "Copy-2", "PRT_610"))
+            Assert.True(WaitFor(Function() CStr(setup.GetValue("margin_top")) = "0.750000", 5))
+        End Using
+    End Sub
 End Class
