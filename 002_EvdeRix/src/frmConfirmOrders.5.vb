@@ -68,7 +68,9 @@ Partial Public Class frmConfirmOrders
                 End If
             End If
 
-            If myStatus = "Warning" Then
+            ' Only a row already in Warning is checked again here; one that just became Warning
+            ' has had its message pushed above.
+            If myStatus = "Warning" AndAlso Convert.ToString(dr("Status")) = "Warning" Then
                 If rmTime <= 0 Then
                     myStatus = "TimedOut"
                     StatusStack.Push("Order # " + Convert.ToString(dr("OrderNumber")) + " has been timed out")
