@@ -4,17 +4,22 @@ Imports System.Xml.Linq
 
 Public Class NccPosTests
 
+    ''' <summary>Waits up to a minute for the order thread to log that it handed the order to the terminal.</summary>
+    Private Shared Sub WaitForTheHandOff()
+        Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
+        For i As Integer = 1 To 120
+            If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For
+            Thread.Sleep(500)
+        Next
+    End Sub
+
     <Fact>
     Public Sub ReceivedOrderReachesTheTerminalWithTheEmployeeAndItsItems()
         Using form = MainWindowTests.FirstRun()
             Config.EmployeeId = New Random().Next(1000, 10000).ToString()
             OrderTests.ReceiveOrder(form, 909)
         End Using
-        Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
-        For i As Integer = 1 To 120
-            If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For
-            Thread.Sleep(500)
-        Next
+        WaitForTheHandOff()
 
         Dim received As XElement
         Using client As New WebClient()
@@ -41,14 +46,16 @@ Public Class NccPosTests
     <Fact>
     Public Sub UnreachableTerminal_IsLoggedAsAnErrorAndNotAsAResponse()
         Using form = MainWindowTests.FirstRun()
+            Dim port = Config.Port
             Config.Port = "1" ' nothing listens there
-            OrderTests.ReceiveOrder(form, 910)
+            Try
+                OrderTests.ReceiveOrder(form, 910)
+                WaitForTheHandOff()
+            Finally
+                ' A config saved later must not keep the unreachable port for the next test.
+                Config.Port = port
+            End Try
         End Using
-        Dim nccLog As String = CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "NCCErrorLog.txt"
-        For i As Integer = 1 To 120
-            If File.Exists(nccLog) AndAlso File.ReadAllText(nccLog).Contains("after SendOrder to NCC") Then Exit For
-            Thread.Sleep(500)
-        Next
 
         Dim errorLog As String = File.ReadAllText(CommonTasks.GetDataStartupPath() & "LOG" & Path.DirectorySeparatorChar & "ErrorLog.txt")
         Assert.Contains("SocketException", errorLog)
