@@ -50,6 +50,8 @@ Public Class CountdownTests
     <Fact>
     Public Sub OlderWindow_NextOrderPassesOverATimedOutOrder()
         Using form = MainWindowTests.FirstRun(), older As New EvdeRix.Form1
+            ' The older window's own countdown timer would time orders out of the shared queue.
+            older.tmrTest.Stop()
             OrderTests.ReceiveOrder(form, 416)
             OrderTests.ReceiveOrder(form, 417)
             CType(EvdeRix.OrderQ.OrderDataQ.Peek(), DataRow)("Status") = "TimedOut"

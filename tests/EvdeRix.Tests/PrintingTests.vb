@@ -209,7 +209,7 @@ Public Class PrintingTests
     <Fact>
     Public Sub SecondHtmlPrintBeforeTheFirstIsDone_GivesTheDefaultPrinterAndPageSetupBack()
         Using form = MainWindowTests.FirstRun()
-            Dim setup = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+            Dim setup = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Internet Explorer\PageSetup")
             setup.SetValue("margin_top", "0.750000")
             Config.DefaultPrinter = "PDF"
             Run("lpadmin", "-d PDF2")
@@ -231,7 +231,7 @@ Public Class PrintingTests
     <Fact>
     Public Sub FourCopies_PutThePageSetupBack()
         Using form = MainWindowTests.FirstRun()
-            Dim setup = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
+            Dim setup = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Internet Explorer\PageSetup")
             setup.SetValue("margin_top", "0.750000")
             Config.NumOfCopies = "4"
             Ctl(Of Timer)(form, "tmrGetPendingOrder").Stop()
