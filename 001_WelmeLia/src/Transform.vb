@@ -14,7 +14,7 @@ Imports System.Threading
 
 Public Class Transform
 
-    Private Class AsynRequest
+    Private Class AsyncRequest
         Public RequestState As HttpWebRequest = Nothing
         Public RequestData As String
         Public RequestByteData As Byte()
@@ -28,7 +28,7 @@ Public Class Transform
         PDF
     End Enum
     ''' <summary>
-    ''' One event serves every asynchronous post in the process: asynOperation takes a lock on it,
+    ''' One event serves every asynchronous post in the process: asyncOperation takes a lock on it,
     ''' so posts run one at a time, resets it and then blocks until the response callback sets it.
     ''' </summary>
     Private Shared allDone As New ManualResetEvent(False)
@@ -155,9 +155,8 @@ Public Class Transform
     Public Shared Function PostXML(ByVal Post_URI_String As String, ByVal XML_data_String As String) As String
         '   Description		:	This function is used to post Xml data to specified uri
 
-        Dim bSucceeded As Boolean = True
         Dim response As String = ""
-        Dim myriter As StreamWriter = Nothing
+        Dim myWriter As StreamWriter = Nothing
         Dim myreader As StreamReader = Nothing
         Dim myWebReq As HttpWebRequest = Nothing
         Dim myWebRes As HttpWebResponse = Nothing
@@ -169,15 +168,15 @@ Public Class Transform
         Try
             ' StreamWriter encodes as UTF-8 by default, and the content type carries no charset.
             ' Closing the writer closes the request stream, which must happen before GetResponse.
-            myriter = New StreamWriter(myWebReq.GetRequestStream())
-            myriter.Write(XML_data_String)
+            myWriter = New StreamWriter(myWebReq.GetRequestStream())
+            myWriter.Write(XML_data_String)
         Catch ex As Exception
             myWebReq = Nothing
             Throw ex
         Finally
-            If Not myriter Is Nothing Then
-                myriter.Close()
-                myriter = Nothing
+            If Not myWriter Is Nothing Then
+                myWriter.Close()
+                myWriter = Nothing
             End If
         End Try
         Try
@@ -239,7 +238,7 @@ Public Class Transform
         '   Description		:	This function is used to post data to the desired URL with the requested ContentType
 
         Dim response As String = ""
-        Dim myriter As StreamWriter = Nothing
+        Dim myWriter As StreamWriter = Nothing
         Dim myreader As StreamReader = Nothing
         Dim myWebReq As HttpWebRequest = Nothing
         Dim myWebRes As HttpWebResponse = Nothing
@@ -249,15 +248,15 @@ Public Class Transform
         myWebReq.ContentType = ContentType
 
         Try
-            myriter = New StreamWriter(myWebReq.GetRequestStream())
-            myriter.Write(DataToPost)
+            myWriter = New StreamWriter(myWebReq.GetRequestStream())
+            myWriter.Write(DataToPost)
         Catch ex As Exception
             myWebReq = Nothing
             Throw ex
         Finally
-            If Not myriter Is Nothing Then
-                myriter.Close()
-                myriter = Nothing
+            If Not myWriter Is Nothing Then
+                myWriter.Close()
+                myWriter = Nothing
             End If
         End Try
         Try
@@ -306,20 +305,16 @@ Public Class Transform
         '   Description		:	This function is used to post string data asynchronously
 
         Dim myRequest As HttpWebRequest = Nothing
-        Dim myResponse As HttpWebResponse
-        Dim ResponseData As System.IO.Stream = Nothing
-        Dim requestWriter As IO.StreamWriter = Nothing
         myRequest = CType(WebRequest.Create(Post_URI_String), HttpWebRequest)
         myRequest.ContentType = Transform.getContentType(contentType)
         ' The length must count UTF-8 bytes, not characters. For example, "é" is 1 character but 2
         ' bytes, so "café" gives 5.
         myRequest.ContentLength = New UTF8Encoding().GetByteCount(data_String)
         myRequest.Method = "POST"
-        Dim requestObj As New AsynRequest()
+        Dim requestObj As New AsyncRequest()
         requestObj.RequestState = myRequest
-        Dim utf8Enc As New UTF8Encoding()
-        requestObj.RequestByteData = utf8Enc.GetBytes(data_String)
-        Return GetString(asynOperation(myRequest, requestObj))
+        requestObj.RequestByteData = New UTF8Encoding().GetBytes(data_String)
+        Return GetString(asyncOperation(myRequest, requestObj))
     End Function
     ''' <summary>
     ''' Any value outside the enum, such as an integer cast to WebContentType, falls back to
@@ -345,27 +340,26 @@ Public Class Transform
         '   Description		:	This function is used to Post byte data in the stream asynchronously
 
         Dim myRequest As HttpWebRequest = Nothing
-        Dim requestObj As AsynRequest
-        Dim requestWriter As IO.StreamWriter = Nothing
+        Dim requestObj As AsyncRequest
         myRequest = CType(WebRequest.Create(Post_URI_String), HttpWebRequest)
         myRequest.ContentType = Transform.getContentType(contentType)
         ' The request-stream callback writes the whole buffer, so the length must match it
         ' exactly.
         myRequest.ContentLength = Buffer.Length
         myRequest.Method = "POST"
-        requestObj = New AsynRequest()
+        requestObj = New AsyncRequest()
         requestObj.RequestState = myRequest
         requestObj.RequestByteData = Buffer
-        Return asynOperation(myRequest, requestObj)
+        Return asyncOperation(myRequest, requestObj)
     End Function
-    Private Shared Function asynOperation(ByVal objReq As HttpWebRequest, ByVal requestObj As AsynRequest) As System.IO.Stream
+    Private Shared Function asyncOperation(ByVal objReq As HttpWebRequest, ByVal requestObj As AsyncRequest) As System.IO.Stream
         SyncLock allDone
             ' Resetting first keeps a Set left over from an earlier call from releasing the wait
             ' before this response arrives.
             allDone.Reset()
             ' The body is written in its own callback. The wait below depends only on the response
             ' callback, which is the only place that sets allDone.
-            Dim GetRequestByteData As IAsyncResult = objReq.BeginGetRequestStream(New AsyncCallback(AddressOf CallBack_At_GetRequestByteData), requestObj)
+            objReq.BeginGetRequestStream(New AsyncCallback(AddressOf CallBack_At_GetRequestByteData), requestObj)
             objReq.BeginGetResponse(New AsyncCallback(AddressOf CallBack_At_GetResponse), requestObj)
             allDone.WaitOne()
             ' An error status or a failed connection is thrown here, to the caller.
@@ -377,16 +371,16 @@ Public Class Transform
         End SyncLock
     End Function
     Private Shared Sub CallBack_At_GetRequestByteData(ByVal asyn As IAsyncResult)
-        Dim req As AsynRequest = CType(asyn.AsyncState, AsynRequest)
+        Dim req As AsyncRequest = CType(asyn.AsyncState, AsyncRequest)
         ' End the operation
         Dim postStream As Stream = req.RequestState.EndGetRequestStream(asyn)
         ' Write to the request stream.
 
-        postStream.Write((req.RequestByteData), 0, req.RequestByteData.Length)
+        postStream.Write(req.RequestByteData, 0, req.RequestByteData.Length)
         postStream.Close()
     End Sub
     Private Shared Sub CallBack_At_GetResponse(ByVal asyn As IAsyncResult)
-        Dim req As AsynRequest = CType(asyn.AsyncState, AsynRequest)
+        Dim req As AsyncRequest = CType(asyn.AsyncState, AsyncRequest)
         ' Keep the response, or the failure, and signal the waiting caller.
         Try
             req.RespState = CType(req.RequestState.EndGetResponse(asyn), HttpWebResponse)
@@ -413,37 +407,33 @@ Public Class Transform
 
         Dim HTMLCode As String = ""
         Dim xmlDataDoc As XmlDataDocument = New XmlDataDocument(xml_Dataset)
-        Dim MemStream02 As MemoryStream
+        Dim xmlStream As MemoryStream
         ' ------------------------------------------------------------------
         ' Starting the procedure of converting given xml to HTML
         ' ------------------------------------------------------------------
         replaceChar(xmlDataDoc)
-        MemStream02 = New MemoryStream()
-        xmlDataDoc.Save(MemStream02)
+        xmlStream = New MemoryStream()
+        xmlDataDoc.Save(xmlStream)
         ' Save leaves the stream at its end. Seek returns the new position, 0, so the reader
         ' starts from the first byte.
-        MemStream02.Position = MemStream02.Seek(0, SeekOrigin.Begin)
-        Dim inputReader As XmlReader = XmlReader.Create(MemStream02)
-        Dim MemStream As New MemoryStream
-        MemStream.Flush()
+        xmlStream.Position = xmlStream.Seek(0, SeekOrigin.Begin)
+        Dim inputReader As XmlReader = XmlReader.Create(xmlStream)
+        Dim htmlStream As New MemoryStream
         Dim outputWriter As System.Xml.XmlWriter
-        Dim XslSetting As New XmlWriterSettings
         ' The writer takes the stylesheet's own xsl:output settings (method, encoding,
-        ' indentation) in place of the new settings object.
-        XslSetting = xslCompiledTrans.OutputSettings
-        
-        outputWriter = XmlWriter.Create(MemStream, XslSetting)
+        ' indentation).
+        Dim XslSetting As XmlWriterSettings = xslCompiledTrans.OutputSettings
+        outputWriter = XmlWriter.Create(htmlStream, XslSetting)
         Try
             xslCompiledTrans.Transform(inputReader, outputWriter)
         Catch exc As Exception
             Throw exc
         End Try
         ' ToArray returns only the written bytes, without the unused part of the internal buffer.
-        Dim tempResult() As Byte = MemStream.ToArray()
+        Dim tempResult() As Byte = htmlStream.ToArray()
         ' Decoding with the encoding the writer used keeps every character. A byte order mark
         ' becomes the character U+FEFF, which is removed next.
-        Dim hh As String = XslSetting.Encoding.GetString(tempResult)
-        HTMLCode = hh
+        HTMLCode = XslSetting.Encoding.GetString(tempResult)
 
         ' ------------------------------------------------------------------
         ' Removing unncessary character and code from result html string
@@ -460,7 +450,7 @@ Public Class Transform
 
         End Try
         xmlDataDoc = Nothing
-        MemStream = Nothing
+        htmlStream = Nothing
         inputReader = Nothing
         outputWriter = Nothing
         tempResult = Nothing
