@@ -27,17 +27,17 @@ namespace RestAdminBL
             DTRes.Columns.Add("Message");
             DS.Tables.Add(DTRes);
 
-            DataTable DTCalender = new DataTable();
-            DTCalender.Columns.Add("PrevYearMask");
-            DTCalender.Columns.Add("ThisYearMask");
-            DTCalender.Columns.Add("NextYearMask");
-            DS.Tables.Add(DTCalender);
+            DataTable DTCalendar = new DataTable();
+            DTCalendar.Columns.Add("PrevYearMask");
+            DTCalendar.Columns.Add("ThisYearMask");
+            DTCalendar.Columns.Add("NextYearMask");
+            DS.Tables.Add(DTCalendar);
 
 
             DataRow DR = DTRes.NewRow();
             // The calendar row is created up front so a row is added to the second table even on
             // failure, keeping Tables[1] present with one row for callers.
-            DataRow drCal = DTCalender.NewRow();
+            DataRow drCal = DTCalendar.NewRow();
             try
             {
                 ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12;

@@ -1,7 +1,5 @@
 using System;
 using System.Text;
-using System.Data;
-using System.Data.SqlClient;
 
 namespace RestAdminBL
 {
@@ -13,17 +11,13 @@ namespace RestAdminBL
         public static string GetDecodedMethod(String xEncodedString)
         {
             // Throws FormatException on invalid Base64 and ArgumentNullException on null.
-            byte[] data = Convert.FromBase64String(xEncodedString);
-            string decodedString = Encoding.UTF8.GetString(data);
-            return decodedString;
+            return Encoding.UTF8.GetString(Convert.FromBase64String(xEncodedString));
         }
 
         public static string GetEncodedMethod(String xObj)
         {
             // Example: "ab" gives bytes 61 62 and returns "YWI=".
-            byte[] data = System.Text.Encoding.UTF8.GetBytes(xObj);
-            string returnValue = System.Convert.ToBase64String(data);
-            return returnValue;
+            return Convert.ToBase64String(Encoding.UTF8.GetBytes(xObj));
         }
     }
 }
