@@ -76,7 +76,7 @@ Namespace Global.RestAdminBL
         End Function
 
         ''' <summary>One table "Settings" with a column for each Config field and one row of their values.</summary>
-        Public Shared Function CreateConnfigSettingsDataset() As DataSet
+        Public Shared Function CreateConfigSettingsDataset() As DataSet
             Dim ds As New DataSet("ConfigSettings")
             Dim dt As DataTable = ds.Tables.Add("Settings")
             Dim row As DataRow = dt.NewRow()

@@ -93,7 +93,7 @@ Namespace Global.RestAdminBL
 
         Public Shared Sub SaveConfigSettings()
             IO.Directory.CreateDirectory(CommonTasks.GetDataStartupPath() & "CONFIG")
-            CommonTasks.CreateConnfigSettingsDataset().WriteXml(CommonTasks.GetDataStartupPath() & "CONFIG\ConfigSettings.xml")
+            CommonTasks.CreateConfigSettingsDataset().WriteXml(CommonTasks.GetDataStartupPath() & "CONFIG\ConfigSettings.xml")
         End Sub
 
         Public Shared Sub Update()

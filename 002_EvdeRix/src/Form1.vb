@@ -1021,7 +1021,7 @@ Partial Public Class Form1
                         Dim _printer As New Printer
 
                         If (IO.File.Exists(ordernumber)) Then
-                            _printer.PrintDocument(ordernumber, 1)
+                            _printer.PrintDocument(ordernumber, Printer.PrintFileType.PDFFile)
                         End If
                         ' MultiSelect is off, so at most one row is selected and the loop stops at
                         ' it.
@@ -1111,7 +1111,7 @@ Partial Public Class Form1
     Private Sub Print(ByVal path As Object)
         Dim _pr As New Printer
 
-        _pr.PrintDocument(path.ToString(), 1)
+        _pr.PrintDocument(path.ToString(), Printer.PrintFileType.PDFFile)
     End Sub
 
     ''' <summary>

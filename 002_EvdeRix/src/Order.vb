@@ -24,7 +24,7 @@ Public Class Order
     ''' </summary>
     Public Sub setOrder(ByVal OrderNumber As String, ByVal Status As String, ByVal QueueTime As DateTime)
 
-        Dim dr As DataRow = Nothing
+        Dim dr As DataRow
         Dim dt As New DataTable
 
         dt.Columns.Add(New DataColumn("OrderNumber", Type.GetType("System.String")))
@@ -50,7 +50,6 @@ Public Class Order
 
         Dim oDs As New DataSet
         Dim sXMLFileName As String = String.Empty
-        Dim bIsValidData As Boolean = False
         Dim oResultDr As DataRow
 
         sXMLFileName = FileIO.RetrieveFile(sOrderNumber, ".xml")

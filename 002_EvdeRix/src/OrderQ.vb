@@ -35,16 +35,12 @@ Public Class OrderQ
     ''' </summary>
     Public Shared Sub addOrder(ByVal drOrderRow As DataRow)
         ''Need to read the XML before adding
-        Dim tempStack As Queue = OrderDataQ
 
         If Not drOrderRow Is Nothing Then
 
-            ' tempStack is the same Queue object as OrderDataQ, so updateXML already sees this
-            ' row.
-            tempStack.Enqueue(drOrderRow)
+            OrderDataQ.Enqueue(drOrderRow)
 
             updateXML()
-            OrderDataQ = tempStack
 
             ''Log a message to the view
             frmConfirmOrders.StatusStack.Push(Convert.ToString("New order arrived #" & drOrderRow("OrderNumber")))
@@ -129,7 +125,6 @@ Public Class OrderQ
     ''' <remarks></remarks>
     Public Shared Function readNextOrder() As DataRow
         If (NofOrders > 0) Then
-            Dim oOrder As New Order
             ' Peek leaves the row queued, so the same order returns until CompleteOrder dequeues
             ' it.
             readNextOrder = OrderDataQ.Peek
@@ -215,15 +210,10 @@ Public Class OrderQ
         ' go to the error log instead of a message box.
         Dim dtCollection As New DataTable("OldOrder")
         Dim odsOrders As New DataSet
-        Dim sOrdersStringData As String = String.Empty
-        Dim sCutOffTime As String = String.Empty
         Dim sXMLFileName As String = CommonClass.GetStartupPathForDataFiles & "OldOrderIndex.xml"
 
-        Dim drOldOrdersRow As DataRow = Nothing
         Dim drOrderRow As DataRow = Nothing
-        Dim iIsNewDateTimeFormat As Integer
         Dim condition As String
-        Dim sNNN As String
         Dim dtmNow As Date
 
         Try

@@ -41,7 +41,6 @@ Public MustInherit Class I_PCLCMD
         ' Returns one row. The command name is whatever the caller passes, not CommandName.
         ' ClientMachineId joins the C drive serial and the location id; for example, "ABC1" and
         ' "7" give "ABC17".
-        Dim sXMLFileName As String = String.Empty
         Dim dtHead As New DataTable
         dtHead.Columns.Add(New DataColumn("CommandName", Type.GetType("System.String")))
         dtHead.Columns.Add(New DataColumn("IPAddress", Type.GetType("System.String")))
@@ -135,34 +134,31 @@ Public Class PCLCMD_CheckIM
     Private Function PrepareXML() As String
         Dim sXMLData As String = String.Empty
         Dim sXSDURL As String = String.Empty
-        Dim oDsTempDs As New DataSet
+        Dim cmdDS As New DataSet
 
-        'Comment: Table names will be - 1. HeaderInformation 2. Data 3. Error
+        ' Table names will be - 1. HeaderInformation 2. Data 3. Error
         Dim oHeaderInformationDT As DataTable
-        Dim oDataDT As DataTable
         Dim oErrorDT As DataTable
 
-        Dim oHeaderInformationDR As DataRow
         Dim oDataDR As DataRow
-        Dim oErrorDR As DataRow
 
-        oDsTempDs.DataSetName = "pAppCommand"
+        cmdDS.DataSetName = "pAppCommand"
 
         'Creating a datatable for populating the header information
         oHeaderInformationDT = GetHeaderInformation("CheckIM")
-        oDsTempDs.Tables.Add(oHeaderInformationDT)
-        oDsTempDs.Tables(0).TableName = "HeaderInformation"
+        cmdDS.Tables.Add(oHeaderInformationDT)
+        cmdDS.Tables(0).TableName = "HeaderInformation"
 
         ' Data gets no columns for this command, only one empty row.
-        oDsTempDs.Tables.Add("Data")
-        oDataDR = oDsTempDs.Tables(1).NewRow
-        oDsTempDs.Tables(1).Rows.Add(oDataDR)
+        cmdDS.Tables.Add("Data")
+        oDataDR = cmdDS.Tables(1).NewRow
+        cmdDS.Tables(1).Rows.Add(oDataDR)
 
         oErrorDT = I_PCLCMD.GetErrorInformation(0, "")
-        oDsTempDs.Tables.Add(oErrorDT)
-        oDsTempDs.Tables(2).TableName = "Error"
+        cmdDS.Tables.Add(oErrorDT)
+        cmdDS.Tables(2).TableName = "Error"
 
-        sXMLData = oDsTempDs.GetXml
+        sXMLData = cmdDS.GetXml
 
         sXSDURL = Config.XSDFileURL
         sXSDURL &= "/PCL_GetPendingOrders.xsd"
@@ -222,47 +218,44 @@ Public Class PCLCMD_ConfirmOrder
     ''' <remarks></remarks>
     Private Function PrepareXML(ByVal iOrderId As Long, ByVal sConfirmStatus As String, Optional ByVal sConfirmationCode As String = "") As String
         Dim sXMLData As String = String.Empty
-        Dim oDsTempDs As New DataSet
-        Dim oDataDT As DataTable
+        Dim cmdDS As New DataSet
         Dim oErrorDT As DataTable
         Dim oHeaderInformationDT As DataTable
-        Dim oHeaderInformationDR As DataRow
         Dim oDataDR As DataRow
-        Dim oErrorDR As DataRow
         Dim sXSDURL As String = String.Empty
 
-        oDsTempDs.DataSetName = "pAppCommand"
+        cmdDS.DataSetName = "pAppCommand"
 
         ' The header carries "setConfirmation", not the CommandName value "ConfirmOrder". This
         ' string is the only command name in the posted XML.
         oHeaderInformationDT = GetHeaderInformation("setConfirmation")
-        oDsTempDs.Tables.Add(oHeaderInformationDT)
-        oDsTempDs.Tables(0).TableName = "HeaderInformation"
+        cmdDS.Tables.Add(oHeaderInformationDT)
+        cmdDS.Tables(0).TableName = "HeaderInformation"
 
 
-        oDsTempDs.Tables.Add("Data")
+        cmdDS.Tables.Add("Data")
 
 
         ' GetXml writes these elements in column order.
-        oDsTempDs.Tables(1).Columns.Add(New DataColumn("OrderId", Type.GetType("System.Int64")))
-        oDsTempDs.Tables(1).Columns.Add(New DataColumn("ConfirmStatus", Type.GetType("System.String")))
-        oDsTempDs.Tables(1).Columns.Add(New DataColumn("ConfirmationCode", Type.GetType("System.String")))
+        cmdDS.Tables(1).Columns.Add(New DataColumn("OrderId", Type.GetType("System.Int64")))
+        cmdDS.Tables(1).Columns.Add(New DataColumn("ConfirmStatus", Type.GetType("System.String")))
+        cmdDS.Tables(1).Columns.Add(New DataColumn("ConfirmationCode", Type.GetType("System.String")))
 
 
-        oDataDR = oDsTempDs.Tables(1).NewRow
+        oDataDR = cmdDS.Tables(1).NewRow
         oDataDR("OrderId") = iOrderId
         oDataDR("ConfirmStatus") = sConfirmStatus
         ' An empty code is an empty string, not DBNull, so the ConfirmationCode element is still
         ' written.
         oDataDR("ConfirmationCode") = sConfirmationCode
-        oDsTempDs.Tables(1).Rows.Add(oDataDR)
+        cmdDS.Tables(1).Rows.Add(oDataDR)
 
 
         oErrorDT = I_PCLCMD.GetErrorInformation(0, "")
-        oDsTempDs.Tables.Add(oErrorDT)
-        oDsTempDs.Tables(2).TableName = "Error"
+        cmdDS.Tables.Add(oErrorDT)
+        cmdDS.Tables(2).TableName = "Error"
 
-        sXMLData = oDsTempDs.GetXml
+        sXMLData = cmdDS.GetXml
 
         sXSDURL = Config.XSDFileURL
         sXSDURL &= "/PCL_ConfirmOrder.xsd"

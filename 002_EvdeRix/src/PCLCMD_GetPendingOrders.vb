@@ -468,7 +468,7 @@ Public Class PCLCMD_GetPendingOrders
 
         fullFileName = FileIO.RetrieveFile(sOrderNumber.ToString(), ".pdf")
 
-        PrintObj.PrintDocument(fullFileName, 1)
+        PrintObj.PrintDocument(fullFileName, Printer.PrintFileType.PDFFile)
     End Sub
 
     Private Sub AddOrderToQ(ByVal sOrderNumber As String, ByVal sStatus As String, ByVal dQTime As DateTime)

@@ -41,12 +41,11 @@ Private Shared Function WriteProfileString( _
     ''' </summary>
     Private Shared strOldPrinter As String = ""
     Private Shared IERegKey As RegistryKey
-    Private IEPrintBG As RegistryKey
 
     ''' <summary>
     ''' Page-setup values saved by PrintHtmlString and written back by PrintHTML.
     ''' </summary>
-    Private Shared hdr, ftr, bMrgn, lMrgn, tMrgn, rMrgn, pBckgrnd As String
+    Private Shared hdr, ftr, bMrgn, lMrgn, tMrgn, rMrgn As String
     ''' <summary>
     ''' HTML prints whose DocumentCompleted handler has not run yet. Only the first saves the
     ''' default printer and page setup, and only the last puts them back.
@@ -228,13 +227,13 @@ Private Shared Function WriteProfileString( _
         End Try
     End Function
 
-    Public Sub PrintDocument(ByVal FilePath As String, ByVal DocumentType As Integer)
+    Public Sub PrintDocument(ByVal FilePath As String, ByVal DocumentType As PrintFileType)
         Try
             ' A missing file is ignored without any message.
             If Not File.Exists(FilePath) Then Exit Sub
 
             ' Only PDF and text types print. Any other value returns without printing.
-            Select Case CType(DocumentType, PrintFileType)
+            Select Case DocumentType
                 Case PrintFileType.PDFFile
                     PrintPDF(FilePath)
 

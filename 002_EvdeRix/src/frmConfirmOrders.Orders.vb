@@ -10,7 +10,6 @@ Imports Microsoft.Win32
 Partial Public Class frmConfirmOrders
     Inherits System.Windows.Forms.Form
 
-    'Declaration
     Private Shared blnIMRunning As Boolean
 
     Private Sub ColorForm()
@@ -638,18 +637,17 @@ Partial Public Class frmConfirmOrders
 
     Private Sub PollOrderQ()
 
-        Dim TimedOutQ As New Queue
         ' Queue.Clone is shallow, so the DataRows here are the same objects as in OrderDataQ, and
-        ' the status written at 624 applies to them. The rebuilt queue replaces OrderDataQ at 640.
-        TimedOutQ = OrderQ.OrderDataQ.Clone
+        ' the status written below applies to them. The rebuilt queue then replaces OrderDataQ.
+        Dim snapshotQ As Queue = OrderQ.OrderDataQ.Clone
 
         Dim NewOrderQ As New Queue
 
         OrderCounter = 0
-        While TimedOutQ.Count > 0
+        While snapshotQ.Count > 0
             Try
 
-                Dim dr As DataRow = TimedOutQ.Dequeue
+                Dim dr As DataRow = snapshotQ.Dequeue
                 Dim dtQueueTime As DateTime = Convert.ToDateTime(dr("QueueTime"))
                 dr("Status") = HandleStatus(dr)
                 NewOrderQ.Enqueue(dr)

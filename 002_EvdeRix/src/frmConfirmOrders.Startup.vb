@@ -5,35 +5,28 @@ Imports System.Threading
 Partial Public Class frmConfirmOrders
     Inherits System.Windows.Forms.Form
 
-#Region "Global Declartions"
-#End Region
-
 #Region "Subroutines"
 
     Public Shared Function UpdateOrderCountXML(ByVal strDate As String, ByVal intCount As Integer)
-        Dim data1 As New DataTable("Message")
-        Dim dataset1 As New DataSet
-        Dim dtrow As DataRow
+        Dim ds As New DataSet
         Dim strPath As String
-        Dim strxml As String = String.Empty
-        strPath = String.Empty
         strPath = GetDataStartupPath() & "DATA\CountMaster\OrderMaster.xml"
 
         Try
             If File.Exists(strPath) Then
-                dataset1.ReadXml(strPath)
+                ds.ReadXml(strPath)
             End If
-            Dim intRowCnt = dataset1.Tables(0).Rows.Count - 1
-            dataset1.Tables(0).Rows(intRowCnt)("Date") = strDate
-            dataset1.Tables(0).Rows(intRowCnt)("OrderCount") = intCount
+            Dim intRowCnt = ds.Tables(0).Rows.Count - 1
+            ds.Tables(0).Rows(intRowCnt)("Date") = strDate
+            ds.Tables(0).Rows(intRowCnt)("OrderCount") = intCount
 
-            dataset1.Tables(0).Rows(intRowCnt).AcceptChanges()
-            dataset1.Tables(0).AcceptChanges()
-            dataset1.AcceptChanges()
+            ds.Tables(0).Rows(intRowCnt).AcceptChanges()
+            ds.Tables(0).AcceptChanges()
+            ds.AcceptChanges()
 
-            dataset1.DataSetName = "OrderMast"
-            dataset1.Tables(0).TableName = "OrderDetails"
-            dataset1.Tables(0).DefaultView.ToTable.WriteXml(strPath, System.Data.XmlWriteMode.WriteSchema)
+            ds.DataSetName = "OrderMast"
+            ds.Tables(0).TableName = "OrderDetails"
+            ds.Tables(0).DefaultView.ToTable.WriteXml(strPath, System.Data.XmlWriteMode.WriteSchema)
         Catch ex As UnauthorizedAccessException
             MessageBox.Show("Application does not have write permission. Please enable write permission to c:/alroNex folder, its sub-folders and files.", "Permission Issue", MessageBoxButtons.OK)
         Catch ex As Exception
@@ -45,8 +38,7 @@ Partial Public Class frmConfirmOrders
 
 
     Public Shared Function ReadOrderCountXML()
-        Dim dataset1 As New DataSet
-        Dim dtrow As DataRow
+        Dim ds As New DataSet
         Dim strPath As String
         strPath = GetDataStartupPath() & "DATA\CountMaster\OrderMaster.xml"
         Dim myxml As New Xml.XmlDocument
@@ -54,16 +46,16 @@ Partial Public Class frmConfirmOrders
         Dim x As Integer
         Try
             myxml.Load(strPath)
-            dataset1.ReadXml(strPath)
-            Dim intRowCnt = dataset1.Tables(0).Rows.Count - 1
+            ds.ReadXml(strPath)
+            Dim intRowCnt = ds.Tables(0).Rows.Count - 1
 
             intNoOfOrdersinLast7days = 0
 
-            For x = 0 To dataset1.Tables(0).Rows.Count - 1
-                intNoOfOrdersinLast7days = intNoOfOrdersinLast7days + Convert.ToInt32(dataset1.Tables(0).Rows(x)("OrderCount"))
+            For x = 0 To ds.Tables(0).Rows.Count - 1
+                intNoOfOrdersinLast7days = intNoOfOrdersinLast7days + Convert.ToInt32(ds.Tables(0).Rows(x)("OrderCount"))
                 If x = intRowCnt Then
-                    strCurDate = Convert.ToString(dataset1.Tables(0).Rows(intRowCnt)("Date"))
-                    intCurOrderCnt = Convert.ToInt32(dataset1.Tables(0).Rows(intRowCnt)("OrderCount"))
+                    strCurDate = Convert.ToString(ds.Tables(0).Rows(intRowCnt)("Date"))
+                    intCurOrderCnt = Convert.ToInt32(ds.Tables(0).Rows(intRowCnt)("OrderCount"))
                 End If
 
             Next
@@ -76,8 +68,7 @@ Partial Public Class frmConfirmOrders
     End Function
 
     Private Sub CreateConfigSettingsXmlFiles()
-        Dim configsettingsdataset As New System.Data.DataSet
-        configsettingsdataset = CreateConnfigSettingsDataset()
+        Dim configsettingsdataset As DataSet = CreateConfigSettingsDataset()
         configsettingsdataset.WriteXml(GetDataStartupPath() & "\CONFIG\ConfigSettings.xml")
     End Sub
 
@@ -204,20 +195,16 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Private Function RetrieveConfigSettingsXML() As System.Data.DataSet
-        Dim ConfigSettingsResult As System.Data.DataSet
         Dim ConfigSettingsXMLResult As String
         Dim sURL As String = "http://printer.selraro.com/xml/"
-        Dim sVersion As String = XMLVersion
         UcStatusBar1.lblPrinterServer.Text = "Connected to Staging Printer Server"
 
         If Convert.ToInt32(System.Configuration.ConfigurationManager.AppSettings("ConnectToPrinterServer")) = 1 Then
             sURL = "http://printer.selraro.com/xml/"
             UcStatusBar1.lblPrinterServer.Text = ""
         End If
-        sURL = sURL & "NCC" & "/" & sVersion & "/ConfigSettings.xml"
+        sURL = sURL & "NCC" & "/" & XMLVersion & "/ConfigSettings.xml"
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
-        Dim strUserAgent As String
-        strUserAgent = System.Configuration.ConfigurationManager.AppSettings("DefaultUserAgentString")
         UpdateErrorLog(sURL)
         ConfigSettingsXMLResult = WelmeLia.Transform.Post(sURL, "text/xml")
 
@@ -227,19 +214,14 @@ Partial Public Class frmConfirmOrders
         readerSettings.DtdProcessing = DtdProcessing.Prohibit
         readerSettings.XmlResolver = Nothing
         dsConfigSettings.ReadXml(XmlReader.Create(strReader, readerSettings))
-        If dsConfigSettings IsNot Nothing Then
-            ConfigSettingsResult = dsConfigSettings
-        Else
-            ConfigSettingsResult = Nothing
-        End If
-        Return ConfigSettingsResult
+        Return dsConfigSettings
     End Function
 
     Private Sub frmConfirmOrders_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ColorForm()
 
-        Dim strCompanyDetails = "<OrderXMLDS>  <Order>    <OrderId>3205929</OrderId>    <OrderNumber>ETB_923</OrderNumber>    <RestLocationId>180</RestLocationId>    <CustId>10783889</CustId>    <CreatedOn>2014-10-15T07:52:37.877-05:00</CreatedOn>    <Status>1</Status>    <PreTaxAmt>1.2500</PreTaxAmt>    <TaxAmt>0.1100</TaxAmt>    <RestSrvcFee>0.0000</RestSrvcFee>    <TotalAmt>1.3600</TotalAmt>    <LookupPaymentTypeId>3</LookupPaymentTypeId>    <PaymentType>$$</PaymentType>    <CCExpDate>2014-10-15T00:00:00-05:00</CCExpDate>    <LookupRestServiceId>1</LookupRestServiceId>    <RestService>Pickup</RestService>    <DeliveryName>Jane Sample</DeliveryName>    <OrderTimeSelection>1</OrderTimeSelection>    <OrderDueOn>2014-10-15T11:30:00-05:00</OrderDueOn>    <SpecialInstructions>*** Test order please do not process ***</SpecialInstructions>    <LookupPartnerId>4</LookupPartnerId>    <CallCenter>false</CallCenter>    <LastChange>2014-10-15T07:52:37.877-05:00</LastChange>    <SessionId>1299345</SessionId>    <ChangeType>1</ChangeType>    <DeliveryTelephone>111-111-1111</DeliveryTelephone>    <IsFirstOrder>true</IsFirstOrder>    <ArchiveStatus>NEW</ArchiveStatus>    <orderTimeStamp>2014-10-15T07:56:49.463-05:00</orderTimeStamp>    <IPAddress>203.0.113.15</IPAddress>    <OrderSequence>2</OrderSequence>    <BrowserInfo>Mozilla/5.0 (Windows NT 6.1) AppleWebKit/537.36 (KHTML, like Gecko) Chrome/37.0.2062.124 Safari/537.36</BrowserInfo>    <RestaurantName>Zendarex Sushi</RestaurantName>    <Addr1>100 Sample Street</Addr1>    <Addr2 />    <City>Sampletown</City>    <State>IL</State>    <ZIP>60000</ZIP>    <Fax>555-555-0101</Fax>    <email1>orders@restaurant.example</email1>    <Header>images/restimages/ab/zendarexSushi/header.jpg</Header>    <RestTelephone>555-555-0102</RestTelephone>    <Country>USA</Country>    <eMail>jane.sample@mail.example</eMail>    <FName>Jane</FName>    <LName>Sample</LName>    <Telephone>111-111-1111</Telephone>    <PaymentName>$$</PaymentName>    <PaymentDescription>Cash</PaymentDescription>    <due>Later Today</due>    <SendType>Send</SendType>    <LPEarned>0</LPEarned>    <CurrBalance>0</CurrBalance>    <BestNextCouponLPs>0</BestNextCouponLPs>    <isCouponDistributed>False</isCouponDistributed>    <BlackListFlag>0</BlackListFlag>    <ConfirmationCode>78</ConfirmationCode>    <CreatedOnDateforCust>Wednesday, October 15, 2014</CreatedOnDateforCust>    <CreatedOnTimeforCust>7:52:37 AM</CreatedOnTimeforCust>    <DueOnDateforCust>Wednesday, October 15, 2014</DueOnDateforCust>    <DueOnTimeforCust>11:30 AM</DueOnTimeforCust>    <CreatedOnDateforRest>10/15/2014</CreatedOnDateforRest>    <CreatedOnTimeforRest>7:52 AM</CreatedOnTimeforRest>    <DueOnDateforRest>10/15/2014</DueOnDateforRest>    <DueOnTimeforRest>11:30 AM</DueOnTimeforRest>    <TimeOutAt>10/15/2014 8:06:49 AM</TimeOutAt>    <OrderItem>      <OrderItemId>9753095</OrderItemId>      <OrderId>3205929</OrderId>      <MenuItemId>16361</MenuItemId>      <MenuCategoryId>2006</MenuCategoryId>      <MenuItemName>Sodas</MenuItemName>      <OrderItemType>0</OrderItemType>      <LookupPortionId>26</LookupPortionId>      <OrderItemDescription />      <OrderCategoryName>Beverages</OrderCategoryName>      <OrderQty>1</OrderQty>      <UnitPrice>1.2500</UnitPrice>      <Amt>1.2500</Amt>      <ItemMnemonic>NA</ItemMnemonic>      <PortionName />      <OrderItemAddOn>        <AddonName>Soda Choice</AddonName>        <OrderItemId>9753095</OrderItemId>        <MenuItemAddOnId>8869</MenuItemAddOnId>        <AddOnMnemonic>NA</AddOnMnemonic>        <MenuAddOnOption>          <OrderItemAddOnId>12791806</OrderItemAddOnId>          <OrderItemId>9753095</OrderItemId>          <MenuItemAddOnId>8869</MenuItemAddOnId>          <MenuAddOnOptionId>9346</MenuAddOnOptionId>          <OrderDetailType>0</OrderDetailType>          <AddOnName>Soda Choice</AddOnName>          <AddOnOptionName>Sprite</AddOnOptionName>          <AddOnOptionPortion>26</AddOnOptionPortion>          <AddOnOptionUnitPrice>0.0000</AddOnOptionUnitPrice>          <AddOnOptionQty>1</AddOnOptionQty>          <AddOnOptionAmt>0.0000</AddOnOptionAmt>          <AddOnOptionQualifier>0</AddOnOptionQualifier>          <AddOnOptionDefault>false</AddOnOptionDefault>          <AddOnOptionMnemonic>NA</AddOnOptionMnemonic>        </MenuAddOnOption>      </OrderItemAddOn>    </OrderItem>  </Order>  <WLCSettings>    <WLCID>8</WLCID>    <WLCName>CLOUD</WLCName>    <OrderingURL>www.selraro.us</OrderingURL>    <AdminURL>http://cloud.admin.selraro.com</AdminURL>    <PoweredBy>selraRo.com</PoweredBy>    <URLFeedBack>http://feedback.selraro.com/</URLFeedBack>    <PoweredByURL>http://www.selraRo.com</PoweredByURL>  </WLCSettings>  <eMailLink>    <ConfirmationURL>http://ping.selraro.com//CatcherPages/eMailLinkConfirmOrder.aspx?id=3205929&amp;code=78&amp;ctype=3</ConfirmationURL>    <NotificationType>3</NotificationType>    <FeedbackURL />  </eMailLink>  <MobileLink>    <Resend>http://ping.selraro.com//wap/MResend.aspx?id=3205929</Resend>    <ConfirmOrder>http://ping.selraro.com//wap/MConfirmOrder.aspx?id=3205929&amp;code=78</ConfirmOrder>  </MobileLink>  <iPhone>    <Resend>http://ping.selraro.com/wap/iResend.aspx?id=3205929</Resend>    <ConfirmOrder>http://ping.selraro.com/wap/iConfirmOrder.aspx?id=3205929&amp;code=78</ConfirmOrder>  </iPhone>  <Table7>    <Code>100</Code>    <Name>8.5X11 Printer</Name>    <Version>1.0</Version>    <Make>SYNSOFT</Make>    <ModelNumber>SYN01</ModelNumber>  </Table7></OrderXMLDS>"
-        GetOrderXML(strCompanyDetails)
+        Dim sampleOrderXml = "<OrderXMLDS>  <Order>    <OrderId>3205929</OrderId>    <OrderNumber>ETB_923</OrderNumber>    <RestLocationId>180</RestLocationId>    <CustId>10783889</CustId>    <CreatedOn>2014-10-15T07:52:37.877-05:00</CreatedOn>    <Status>1</Status>    <PreTaxAmt>1.2500</PreTaxAmt>    <TaxAmt>0.1100</TaxAmt>    <RestSrvcFee>0.0000</RestSrvcFee>    <TotalAmt>1.3600</TotalAmt>    <LookupPaymentTypeId>3</LookupPaymentTypeId>    <PaymentType>$$</PaymentType>    <CCExpDate>2014-10-15T00:00:00-05:00</CCExpDate>    <LookupRestServiceId>1</LookupRestServiceId>    <RestService>Pickup</RestService>    <DeliveryName>Jane Sample</DeliveryName>    <OrderTimeSelection>1</OrderTimeSelection>    <OrderDueOn>2014-10-15T11:30:00-05:00</OrderDueOn>    <SpecialInstructions>*** Test order please do not process ***</SpecialInstructions>    <LookupPartnerId>4</LookupPartnerId>    <CallCenter>false</CallCenter>    <LastChange>2014-10-15T07:52:37.877-05:00</LastChange>    <SessionId>1299345</SessionId>    <ChangeType>1</ChangeType>    <DeliveryTelephone>111-111-1111</DeliveryTelephone>    <IsFirstOrder>true</IsFirstOrder>    <ArchiveStatus>NEW</ArchiveStatus>    <orderTimeStamp>2014-10-15T07:56:49.463-05:00</orderTimeStamp>    <IPAddress>203.0.113.15</IPAddress>    <OrderSequence>2</OrderSequence>    <BrowserInfo>Mozilla/5.0 (Windows NT 6.1) AppleWebKit/537.36 (KHTML, like Gecko) Chrome/37.0.2062.124 Safari/537.36</BrowserInfo>    <RestaurantName>Zendarex Sushi</RestaurantName>    <Addr1>100 Sample Street</Addr1>    <Addr2 />    <City>Sampletown</City>    <State>IL</State>    <ZIP>60000</ZIP>    <Fax>555-555-0101</Fax>    <email1>orders@restaurant.example</email1>    <Header>images/restimages/ab/zendarexSushi/header.jpg</Header>    <RestTelephone>555-555-0102</RestTelephone>    <Country>USA</Country>    <eMail>jane.sample@mail.example</eMail>    <FName>Jane</FName>    <LName>Sample</LName>    <Telephone>111-111-1111</Telephone>    <PaymentName>$$</PaymentName>    <PaymentDescription>Cash</PaymentDescription>    <due>Later Today</due>    <SendType>Send</SendType>    <LPEarned>0</LPEarned>    <CurrBalance>0</CurrBalance>    <BestNextCouponLPs>0</BestNextCouponLPs>    <isCouponDistributed>False</isCouponDistributed>    <BlackListFlag>0</BlackListFlag>    <ConfirmationCode>78</ConfirmationCode>    <CreatedOnDateforCust>Wednesday, October 15, 2014</CreatedOnDateforCust>    <CreatedOnTimeforCust>7:52:37 AM</CreatedOnTimeforCust>    <DueOnDateforCust>Wednesday, October 15, 2014</DueOnDateforCust>    <DueOnTimeforCust>11:30 AM</DueOnTimeforCust>    <CreatedOnDateforRest>10/15/2014</CreatedOnDateforRest>    <CreatedOnTimeforRest>7:52 AM</CreatedOnTimeforRest>    <DueOnDateforRest>10/15/2014</DueOnDateforRest>    <DueOnTimeforRest>11:30 AM</DueOnTimeforRest>    <TimeOutAt>10/15/2014 8:06:49 AM</TimeOutAt>    <OrderItem>      <OrderItemId>9753095</OrderItemId>      <OrderId>3205929</OrderId>      <MenuItemId>16361</MenuItemId>      <MenuCategoryId>2006</MenuCategoryId>      <MenuItemName>Sodas</MenuItemName>      <OrderItemType>0</OrderItemType>      <LookupPortionId>26</LookupPortionId>      <OrderItemDescription />      <OrderCategoryName>Beverages</OrderCategoryName>      <OrderQty>1</OrderQty>      <UnitPrice>1.2500</UnitPrice>      <Amt>1.2500</Amt>      <ItemMnemonic>NA</ItemMnemonic>      <PortionName />      <OrderItemAddOn>        <AddonName>Soda Choice</AddonName>        <OrderItemId>9753095</OrderItemId>        <MenuItemAddOnId>8869</MenuItemAddOnId>        <AddOnMnemonic>NA</AddOnMnemonic>        <MenuAddOnOption>          <OrderItemAddOnId>12791806</OrderItemAddOnId>          <OrderItemId>9753095</OrderItemId>          <MenuItemAddOnId>8869</MenuItemAddOnId>          <MenuAddOnOptionId>9346</MenuAddOnOptionId>          <OrderDetailType>0</OrderDetailType>          <AddOnName>Soda Choice</AddOnName>          <AddOnOptionName>Sprite</AddOnOptionName>          <AddOnOptionPortion>26</AddOnOptionPortion>          <AddOnOptionUnitPrice>0.0000</AddOnOptionUnitPrice>          <AddOnOptionQty>1</AddOnOptionQty>          <AddOnOptionAmt>0.0000</AddOnOptionAmt>          <AddOnOptionQualifier>0</AddOnOptionQualifier>          <AddOnOptionDefault>false</AddOnOptionDefault>          <AddOnOptionMnemonic>NA</AddOnOptionMnemonic>        </MenuAddOnOption>      </OrderItemAddOn>    </OrderItem>  </Order>  <WLCSettings>    <WLCID>8</WLCID>    <WLCName>CLOUD</WLCName>    <OrderingURL>www.selraro.us</OrderingURL>    <AdminURL>http://cloud.admin.selraro.com</AdminURL>    <PoweredBy>selraRo.com</PoweredBy>    <URLFeedBack>http://feedback.selraro.com/</URLFeedBack>    <PoweredByURL>http://www.selraRo.com</PoweredByURL>  </WLCSettings>  <eMailLink>    <ConfirmationURL>http://ping.selraro.com//CatcherPages/eMailLinkConfirmOrder.aspx?id=3205929&amp;code=78&amp;ctype=3</ConfirmationURL>    <NotificationType>3</NotificationType>    <FeedbackURL />  </eMailLink>  <MobileLink>    <Resend>http://ping.selraro.com//wap/MResend.aspx?id=3205929</Resend>    <ConfirmOrder>http://ping.selraro.com//wap/MConfirmOrder.aspx?id=3205929&amp;code=78</ConfirmOrder>  </MobileLink>  <iPhone>    <Resend>http://ping.selraro.com/wap/iResend.aspx?id=3205929</Resend>    <ConfirmOrder>http://ping.selraro.com/wap/iConfirmOrder.aspx?id=3205929&amp;code=78</ConfirmOrder>  </iPhone>  <Table7>    <Code>100</Code>    <Name>8.5X11 Printer</Name>    <Version>1.0</Version>    <Make>SYNSOFT</Make>    <ModelNumber>SYN01</ModelNumber>  </Table7></OrderXMLDS>"
+        GetOrderXML(sampleOrderXml)
         Dim NextOrderDataRow As System.Data.DataRow
 
         Try
@@ -248,8 +230,7 @@ Partial Public Class frmConfirmOrders
                 CreateFolderForConfigSettings()
                 CreateDataDirectory()
                 CreateDirectoryForOrders()
-                Dim ConfigSettingsDataSet As New System.Data.DataSet
-                ConfigSettingsDataSet = RetrieveConfigSettingsXML()
+                Dim ConfigSettingsDataSet As DataSet = RetrieveConfigSettingsXML()
                 If ConfigSettingsDataSet IsNot Nothing Then
                     InitConfig(ConfigSettingsDataSet)
                 End If

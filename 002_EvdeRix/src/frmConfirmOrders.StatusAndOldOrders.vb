@@ -516,7 +516,7 @@ Partial Public Class frmConfirmOrders
                 strPath = GetPathForOrderFiles() & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Substring(0, grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.IndexOf("_")) & Path.DirectorySeparatorChar & grdOldOrders.Rows(currentrowindex).Cells("OrderNumber").Value.ToString.Trim() & ".pdf"
                 Dim ph As Printer = New Printer
                 If File.Exists(strPath) Then
-                    ph.PrintDocument(strPath, 1)
+                    ph.PrintDocument(strPath, Printer.PrintFileType.PDFFile)
                 End If
                 Exit For
             End If
