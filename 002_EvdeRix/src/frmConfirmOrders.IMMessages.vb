@@ -102,11 +102,9 @@ Partial Public Class frmConfirmOrders
     Public Sub addIMMessageXML(Optional ByVal blnRebuild As Boolean = True)
         Try
 
-            Dim dt As DataTable
             Dim dr As DataRow
             Dim ds As New DataSet
             Dim strFilePath As String = CommonClass.GetDataStartupPath & "DATA\IMMESSAGES\IMmessages.xml"
-            Dim strMessageCount As Integer = 0
 
             Dim doc As New XmlDocument()
             doc.Load(strFilePath)
@@ -137,8 +135,8 @@ Partial Public Class frmConfirmOrders
         Catch ex As Exception
 
             ' Only an empty or rootless file is rebuilt with the schema and the add retried, once:
-            ' a file that stays rootless, or a missing file or folder, ends in the message box. The
-            ' test relies on the exception's message text.
+            ' a file that stays rootless, or a missing file or folder, ends in the message box. This
+            ' check relies on the exception's message text.
             If blnRebuild AndAlso ex.Message.ToLower.Contains("root element is missing") = True Then
 
                 CreateIMMessageXML()
@@ -150,11 +148,7 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Public Sub updateIMMessageXML(ByVal dr As DataRow)
-        Dim dt As New DataTable("Message")
         Dim ds As New DataSet
-        Dim strOrderId, strMessage As String
-        strOrderId = String.Empty
-        strMessage = String.Empty
 
         Dim strDataFilePath As String = CommonClass.GetDataStartupPath & "DATA\IMMESSAGES\IMmessages.xml"
 

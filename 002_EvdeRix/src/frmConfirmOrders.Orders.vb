@@ -229,14 +229,13 @@ Partial Public Class frmConfirmOrders
 
     Private Sub bgwGetPendingOrder_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwGetPendingOrder.RunWorkerCompleted
         If Not IsNothing(e.Result) AndAlso e.Result.ToString.Length > 0 Then
-            Dim IEPrinterName As String
             Try
                 Try
                     ' The current IE page setup is read before it is overwritten, so that
                     ' PrintHTML's Finally block can write the same values back after the last
                     ' copy.
                     IERegKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\PageSetup", True)
-                    IEPrint_Background = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\Main", True)
+                    IEMainKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Internet Explorer\Main", True)
 
                     If Not (IERegKey Is Nothing) Then
                         ' A missing value reads as the default 0, which becomes the string "0" and
@@ -262,7 +261,7 @@ Partial Public Class frmConfirmOrders
                         margin_top = "0.750000"
                     End If
 
-                    print_background = CStr(IEPrint_Background.GetValue("Print_Background"))
+                    print_background = CStr(IEMainKey.GetValue("Print_Background"))
                     ' WebBrowser prints through IE's page setup, so headers and footers are
                     ' blanked, margins cut to 0.10 and background printing turned on for the order
                     ' slip.
@@ -272,15 +271,14 @@ Partial Public Class frmConfirmOrders
                     IERegKey.SetValue("margin_left", "0.10")
                     IERegKey.SetValue("margin_right", "0.10")
                     IERegKey.SetValue("margin_top", "0.10")
-                    IEPrint_Background.SetValue("Print_Background", "yes")
+                    IEMainKey.SetValue("Print_Background", "yes")
 
                     ' WebBrowser.Print sends to the Windows default printer. The old default is
                     ' kept in strOldPrinter and the configured printer is made the default.
                     ' PrintHTML restores it after the last copy.
                     strOldPrinter = Printer.GetWindowsDefaultPrinter()
                     Dim prtr As Printer = New Printer
-                    IEPrinterName = Config.DefaultPrinter
-                    prtr.ChangeWindowsPrinter(IEPrinterName)
+                    prtr.ChangeWindowsPrinter(Config.DefaultPrinter)
 
                 Catch ex As Exception
                     CreateErrorLog(ex)
@@ -345,7 +343,7 @@ Partial Public Class frmConfirmOrders
         ' after three such passes printing happens after the loop.
         Dim strWindowsDefaultPrinter As String = Printer.GetWindowsDefaultPrinter()
         Dim i As Integer = 0
-        Dim blnChangedDefaultPrinter As Boolean = False
+        Dim blnPrinted As Boolean = False
 
         Try
 
@@ -356,12 +354,12 @@ Partial Public Class frmConfirmOrders
                     strWindowsDefaultPrinter = Printer.GetWindowsDefaultPrinter()
                 Else
                     webBrowser.Print()
-                    blnChangedDefaultPrinter = True
+                    blnPrinted = True
                     Exit For
                 End If
             Next
 
-            If Not blnChangedDefaultPrinter Then
+            If Not blnPrinted Then
                 webBrowser.Print()
                 UpdateErrorLog("Windows failed to change the default printer in 3 tries")
             End If
@@ -385,7 +383,7 @@ Partial Public Class frmConfirmOrders
                 IERegKey.SetValue("margin_left", margin_left)
                 IERegKey.SetValue("margin_right", margin_right)
                 IERegKey.SetValue("margin_top", margin_top)
-                IEPrint_Background.SetValue("Print_Background", print_background)
+                IEMainKey.SetValue("Print_Background", print_background)
                 Try
                     prtr.ChangeWindowsPrinter(strOldPrinter)
                 Catch ex As Exception

@@ -25,64 +25,63 @@ Partial Public Class frmConfirmOrders
     ''' </summary>
     Public Function HandleStatus(ByVal dr As DataRow) As String
 
-        Dim myStatus As String
-        myStatus = Convert.ToString(dr("Status"))
+        Dim orderStatus As String
+        orderStatus = Convert.ToString(dr("Status"))
         Dim dtQueued As DateTime
-        Dim QTime As TimeSpan
-        Dim rmTime As Long
-        Dim strDiff As String
+        Dim elapsed As TimeSpan
+        Dim remainingMs As Long
 
         ' These conversions run outside the Try, so a bad QueueTime or TotalTimeOut throws to the
         ' caller instead of being logged.
         dtQueued = Convert.ToDateTime(dr("QueueTime"))
 
-        QTime = DateTime.Now.Subtract(dtQueued)
+        elapsed = DateTime.Now.Subtract(dtQueued)
 
         ' TotalTimeOut and WTO are in milliseconds, because they are compared with
-        ' TotalMilliseconds. For example, with a 300000 ms timeout and 150000 ms elapsed, rmTime
-        ' is 150000.
-        rmTime = Convert.ToInt64(Config.TotalTimeOut) - QTime.TotalMilliseconds
-        strDiff = Convert.ToInt64(Config.TotalTimeOut).ToString
+        ' TotalMilliseconds. For example, with a 300000 ms timeout and 150000 ms elapsed,
+        ' remainingMs is 150000.
+        remainingMs = Convert.ToInt64(Config.TotalTimeOut) - elapsed.TotalMilliseconds
 
         Try
-            If myStatus = "Pending" Then
-                ' A pending order becomes "Warning" when 0 < rmTime <= WTO, and "TimedOut" when
-                ' rmTime <= 0.
-                If rmTime <= Convert.ToInt64(Config.WTO) And rmTime > 0 Then
-                    myStatus = "Warning"
-                    Dim tnum, tfrac As Decimal
-                    ' rmTime 150000 gives tnum 2.5, shown as "2 minute(s) and 30 seconds". Below
-                    ' one minute, 45000 gives tnum 0.75, shown as "45 seconds".
-                    tnum = rmTime / 60000
-                    If tnum >= 1 Then
-                        tfrac = tnum - Decimal.Truncate(tnum)
-                        StatusStack.Push("Only " & Decimal.Truncate(tnum).ToString() & " minute(s) and " & Math.Round(tfrac * 60).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
+            If orderStatus = "Pending" Then
+                ' A pending order becomes "Warning" when 0 < remainingMs <= WTO, and "TimedOut"
+                ' when remainingMs <= 0.
+                If remainingMs <= Convert.ToInt64(Config.WTO) And remainingMs > 0 Then
+                    orderStatus = "Warning"
+                    Dim minutesLeft, tfrac As Decimal
+                    ' remainingMs 150000 gives minutesLeft 2.5, shown as "2 minute(s) and 30
+                    ' seconds". Below one minute, 45000 gives minutesLeft 0.75, shown as "45
+                    ' seconds".
+                    minutesLeft = remainingMs / 60000
+                    If minutesLeft >= 1 Then
+                        tfrac = minutesLeft - Decimal.Truncate(minutesLeft)
+                        StatusStack.Push("Only " & Decimal.Truncate(minutesLeft).ToString() & " minute(s) and " & Math.Round(tfrac * 60).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
                     Else
-                        tfrac = tnum * 60
+                        tfrac = minutesLeft * 60
                         StatusStack.Push("Only " & Math.Round(tfrac).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
                     End If
 
-                ElseIf rmTime <= 0 Then
-                    myStatus = "TimedOut"
+                ElseIf remainingMs <= 0 Then
+                    orderStatus = "TimedOut"
                     StatusStack.Push("Order # " + Convert.ToString(dr("OrderNumber")) + " has been timed out")
                 End If
             End If
 
             ' Only a row already in Warning is checked again here; one that just became Warning
             ' has had its message pushed above.
-            If myStatus = "Warning" AndAlso Convert.ToString(dr("Status")) = "Warning" Then
-                If rmTime <= 0 Then
-                    myStatus = "TimedOut"
+            If orderStatus = "Warning" AndAlso Convert.ToString(dr("Status")) = "Warning" Then
+                If remainingMs <= 0 Then
+                    orderStatus = "TimedOut"
                     StatusStack.Push("Order # " + Convert.ToString(dr("OrderNumber")) + " has been timed out")
                 Else
-                    If rmTime > 0 Then
-                        Dim tnum, tfrac As Decimal
-                        tnum = rmTime / 60000
-                        If tnum >= 1 Then
-                            tfrac = tnum - Decimal.Truncate(tnum)
-                            StatusStack.Push("Only " & Decimal.Truncate(tnum).ToString() & " minute(s) and " & Math.Round(tfrac * 60).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
+                    If remainingMs > 0 Then
+                        Dim minutesLeft, tfrac As Decimal
+                        minutesLeft = remainingMs / 60000
+                        If minutesLeft >= 1 Then
+                            tfrac = minutesLeft - Decimal.Truncate(minutesLeft)
+                            StatusStack.Push("Only " & Decimal.Truncate(minutesLeft).ToString() & " minute(s) and " & Math.Round(tfrac * 60).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
                         Else
-                            tfrac = tnum * 60
+                            tfrac = minutesLeft * 60
                             StatusStack.Push("Only " & Math.Round(tfrac).ToString() & " seconds remaining to confirm order # " + Convert.ToString(dr("OrderNumber")))
                         End If
 
@@ -93,7 +92,7 @@ Partial Public Class frmConfirmOrders
         Catch ex As Exception
             CreateErrorLog(ex)
         End Try
-        Return myStatus
+        Return orderStatus
 
     End Function
 
@@ -104,7 +103,7 @@ Partial Public Class frmConfirmOrders
         Me.UcStatusBar1.lblStatus.Text = "Waiting for orders..."
         Dim msg As String
         msg = String.Empty
-        Dim FlagStack As Boolean = False
+        Dim showMessage As Boolean = False
         Try
             ' The stack gives newest messages first. Messages below the one shown stay for later
             ' ticks, and skipped ones are discarded.
@@ -115,7 +114,7 @@ Partial Public Class frmConfirmOrders
                 ' countdowns for orders already handled are dropped.
                 If msg.IndexOf("#") > 0 Then
                     If msg.IndexOf("timed out") > 0 Then
-                        FlagStack = True
+                        showMessage = True
                         Exit Do
                     End If
                     Dim ds As DataSet
@@ -124,17 +123,17 @@ Partial Public Class frmConfirmOrders
                     If ds.Tables.Count > 0 Then
                         For Each dr As DataRow In ds.Tables(0).Rows
                             If (msg.IndexOf(dr("OrderNumber").ToString()) > 0) Then
-                                FlagStack = True
+                                showMessage = True
                                 Exit Do
                             End If
                         Next
                     End If
                 Else
-                    FlagStack = True
+                    showMessage = True
                     Exit Do
                 End If
             Loop
-            If FlagStack = True Then
+            If showMessage = True Then
                 Me.UcStatusBar1.lblStatus.Text = msg
             End If
         Catch ex As Exception
@@ -170,7 +169,6 @@ Partial Public Class frmConfirmOrders
             Me.Refresh()
             Me.tmrDisplayThankU.Start()
             Dim dr As DataRow = Nothing
-            Dim strAllOrderPath As String
             Dim dsConfirmation As DataSet
             dsConfirmation = New DataSet ' to input confirmation code in xml
             Dim strOrderPath As String
@@ -222,9 +220,6 @@ Partial Public Class frmConfirmOrders
         Me.lblStatus.BackColor = Color.FromArgb(254, 93, 27)
         Me.pnlStatus.BackColor = Color.FromArgb(254, 93, 27)
         Me.lblStatus.ForeColor = Color.Black
-        Dim strOldOrderIndexFile As String
-        strOldOrderIndexFile = GetStartupPathForDataFiles() + "OldOrderIndex.xml"
-
         If bgwShowOldOrders.IsBusy = False Then bgwShowOldOrders.RunWorkerAsync()
 
         Me.Refresh()

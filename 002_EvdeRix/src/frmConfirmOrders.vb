@@ -85,7 +85,7 @@ Partial Public Class frmConfirmOrders
     Public Shared copyHTML As String = ""
     Public Shared XMLVersion As String = ""
     Dim IERegKey As Microsoft.Win32.RegistryKey
-    Dim IEPrint_Background As Microsoft.Win32.RegistryKey
+    Dim IEMainKey As Microsoft.Win32.RegistryKey
 
 
     Dim header As String
@@ -113,9 +113,6 @@ Partial Public Class frmConfirmOrders
     Private strIMCommand As String = ""
     Private strIMBroadcast As String = ""
     Private strIMOrderId As String = ""
-    Private strUser As String
-    Private strPwd As String
-    Dim NoOfPoll As Integer = 0
     Dim PolledTillNow As Integer = 0
     Dim blnPrintWOConnectivity As Boolean = True
     Dim jid As jabber.JID
