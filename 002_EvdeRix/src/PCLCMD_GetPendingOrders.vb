@@ -195,7 +195,7 @@ Public Class PCLCMD_GetPendingOrders
             If cmdResponseXML = "" Then
                 Return ""
             ElseIf cmdResponseXML.Contains("GetPendingOrders_Response") Then
-                Return ValidateClient(cmdResponseXML)
+                Return GetEventDescription(cmdResponseXML)
             End If
 
             Dim encoding As UTF8Encoding = New UTF8Encoding()
@@ -606,24 +606,24 @@ Public Class PCLCMD_GetPendingOrders
 
 #End Region
 
-    Private Function ValidateClient(ByVal sXML As String) As String
+    Private Function GetEventDescription(ByVal sXML As String) As String
         Dim xClientXML As XmlDocument = New XmlDocument()
         Dim xmlNodeList As XmlNodeList
 
-        Dim ClientId As Int16
+        Dim eventId As Int16
 
-        Dim ClientType As String = String.Empty
+        Dim description As String = String.Empty
 
         xClientXML.LoadXml(sXML)
 
         Dim xElem As XmlElement = xClientXML.DocumentElement
 
         xmlNodeList = xElem.SelectNodes("/evteRenCommand/Data/EventId")
-        ClientId = CType(xmlNodeList.Item(0).InnerText, Short)
+        eventId = CType(xmlNodeList.Item(0).InnerText, Short)
         xmlNodeList = xElem.SelectNodes("/evteRenCommand/Data/EventDescription")
-        ClientType = xmlNodeList.Item(0).InnerText
+        description = xmlNodeList.Item(0).InnerText
 
-        Return ClientType
+        Return description
 
     End Function
 

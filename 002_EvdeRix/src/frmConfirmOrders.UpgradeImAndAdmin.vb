@@ -25,40 +25,36 @@ Partial Public Class frmConfirmOrders
     Private Sub UpgradeApp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpgradeApp.Click
         Try
             Cursor = Cursors.WaitCursor
-            Dim gpo As New PCLCMD_GetVersionDetails
-            Dim strResult As String = gpo.processCommand
+            Dim getVersion As New PCLCMD_GetVersionDetails
+            Dim strResult As String = getVersion.processCommand
             If strResult.Contains("GetPendingOrders_Response") = False Then
                 Dim ascii As New System.Text.ASCIIEncoding()
                 Dim mStream As New System.IO.MemoryStream(ascii.GetBytes(strResult))
-                Dim odata As DataSet = New DataSet()
-                odata.ReadXml(mStream)
-                If odata.Tables.Contains("Table") AndAlso (odata.Tables("Table").Rows.Count > 0) Then
+                Dim dsVersion As DataSet = New DataSet()
+                dsVersion.ReadXml(mStream)
+                If dsVersion.Tables.Contains("Table") AndAlso (dsVersion.Tables("Table").Rows.Count > 0) Then
                     Dim dblCurVer As Double
                     Dim dblNewVer As Double
-                    dblCurVer = odata.Tables("Table").Rows(0).Item("CurrentVersion").ToString
-                    dblNewVer = odata.Tables("Table").Rows(0).Item("NewVersion").ToString
+                    dblCurVer = dsVersion.Tables("Table").Rows(0).Item("CurrentVersion").ToString
+                    dblNewVer = dsVersion.Tables("Table").Rows(0).Item("NewVersion").ToString
                     If (dblCurVer < dblNewVer) Then
                         'Download the latest upgrade
-                        Dim strDownloadUrl As String = String.Empty
-                        strDownloadUrl = ConfigurationManager.AppSettings("PrinterApDownloadUrl") & "/prap" & dblNewVer.ToString & ".zip"
+                        Dim strDownloadUrl As String = ConfigurationManager.AppSettings("PrinterApDownloadUrl") & "/prap" & dblNewVer.ToString & ".zip"
 
                         ' If the folder exists, delete it
-                        Dim strFilename As String = String.Empty
-                        strFilename = Application.StartupPath & "\downloads\"
+                        Dim downloadFolder As String = Application.StartupPath & "\downloads\"
 
-                        Dim fileExists As Boolean
-                        fileExists = My.Computer.FileSystem.DirectoryExists(strFilename)
-                        If fileExists Then
-                            My.Computer.FileSystem.DeleteDirectory(strFilename, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
+                        If My.Computer.FileSystem.DirectoryExists(downloadFolder) Then
+                            My.Computer.FileSystem.DeleteDirectory(downloadFolder, Microsoft.VisualBasic.FileIO.DeleteDirectoryOption.DeleteAllContents)
                         End If
-                        My.Computer.FileSystem.CreateDirectory(strFilename) ' Mono's DownloadFile doesn't create it as .NET's does
-                        My.Computer.Network.DownloadFile(strDownloadUrl, strFilename & "prap" & dblNewVer.ToString & ".zip")
+                        My.Computer.FileSystem.CreateDirectory(downloadFolder) ' Mono's DownloadFile doesn't create it as .NET's does
+                        My.Computer.Network.DownloadFile(strDownloadUrl, downloadFolder & "prap" & dblNewVer.ToString & ".zip")
                         Dim zipArchiver As New ZipForge
                         Dim strArguments As String
                         Try
-                            zipArchiver.FileName = strFilename & "prap" & dblNewVer.ToString & ".zip"
+                            zipArchiver.FileName = downloadFolder & "prap" & dblNewVer.ToString & ".zip"
                             zipArchiver.OpenArchive(System.IO.FileMode.Open)
-                            zipArchiver.BaseDir = strFilename & "prap" & dblNewVer.ToString
+                            zipArchiver.BaseDir = downloadFolder & "prap" & dblNewVer.ToString
                             zipArchiver.ExtractFiles("prap" & dblNewVer.ToString & ".msi")
                             zipArchiver.CloseArchive()
                         Catch e2 As ComponentAce.Compression.Archiver.ArchiverException
@@ -67,19 +63,18 @@ Partial Public Class frmConfirmOrders
                         End Try
 
 
-                        Dim MSIFILE As String = strFilename & "prap" & dblNewVer.ToString & "\prap" & dblNewVer.ToString & ".msi"
+                        Dim msiPath As String = downloadFolder & "prap" & dblNewVer.ToString & "\prap" & dblNewVer.ToString & ".msi"
                         strArguments = "/qb+"
 
-                        Dim clsProcess As Process
-                        clsProcess = Process.Start(MSIFILE, strArguments)
-                        clsProcess.WaitForExit()
+                        Dim installer As Process = Process.Start(msiPath, strArguments)
+                        installer.WaitForExit()
                         '-------------------------------------------------------------------------------
                         Dim sver As New PCLCMD_SetVersionDetails
-                        Dim sverResult As String = sver.processCommand(dblNewVer)
+                        sver.processCommand(dblNewVer)
                     End If
                 End If
             Else
-                MessageBox.Show(ValidateClient(strResult))
+                MessageBox.Show(GetEventDescription(strResult))
             End If
 
         Catch ex As Exception
@@ -89,9 +84,9 @@ Partial Public Class frmConfirmOrders
             Cursor = Cursors.Arrow
         End Try
     End Sub
-    Private Function ValidateClient(ByVal sXML As String) As String
+    Private Function GetEventDescription(ByVal sXML As String) As String
         Dim retVal As String
-        Dim retdescription As String
+        Dim description As String
         Dim doc As New XmlDocument()
         doc.XmlResolver = Nothing
         retVal = String.Empty
@@ -102,8 +97,8 @@ Partial Public Class frmConfirmOrders
         nodelist = el.SelectNodes("/pAppCommand/Data/EventId")
         retVal = CShort(nodelist.Item(0).InnerText)
         nodelist = el.SelectNodes("/pAppCommand/Data/EventDescription")
-        retdescription = nodelist.Item(0).InnerText
-        Return retdescription
+        description = nodelist.Item(0).InnerText
+        Return description
 
     End Function
 
