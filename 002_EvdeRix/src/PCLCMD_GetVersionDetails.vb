@@ -13,34 +13,18 @@ Public Class PCLCMD_GetVersionDetails
 
     Public Shadows Function processCommand() As String
 
-        Try
-
-            Dim sXML As String = String.Empty
-            Dim cmdXML As String = String.Empty
-            Dim cmdResponseXML As String = String.Empty
-
-            sXML = PrepareXML()
-            'ignore when server is sending 100-Continue in response header. It Waits for client to send Request body.
-            'Client already sent the Request body with Request Header. Just ignore client will wait for 100-continue
-            System.Net.ServicePointManager.Expect100Continue = False
-            cmdResponseXML = WelmeLia.Transform.PostXML(Config.PostUrl.ToString(), sXML, "text/xml")
-
-            Return cmdResponseXML
-
-        Catch ex As Exception
-
-            Throw ex
-
-        End Try
+        Dim sXML As String = PrepareXML()
+        'ignore when server is sending 100-Continue in response header. It Waits for client to send Request body.
+        'Client already sent the Request body with Request Header. Just ignore client will wait for 100-continue
+        System.Net.ServicePointManager.Expect100Continue = False
+        Return WelmeLia.Transform.PostXML(Config.PostUrl.ToString(), sXML, "text/xml")
 
     End Function
 
     Private Function PrepareXML() As String
-        Dim cmdXML As String = String.Empty
         Dim cmdDS As DataSet = New DataSet()
         Dim cmdDT As DataTable
         Dim cmdDR As DataRow
-        Dim xmlText As String = String.Empty
 
         cmdDS.DataSetName = "evteRenCommand"
         cmdDT = I_PCLCMD.GetHeaderInformation(CommandName())
@@ -55,16 +39,8 @@ Public Class PCLCMD_GetVersionDetails
         cmdDS.Tables.Add(cmdDT)
         cmdDS.Tables(2).TableName = "Error"
 
-        xmlText = cmdDS.GetXml()
-        cmdXML = String.Empty
-
-        Dim xsdUrl As String = String.Empty
-        xsdUrl = Config.XSDFileURL
-        xsdUrl += "/PCL_GetVersionDetails.xsd"
-        cmdXML = xmlText.Replace("<evteRenCommand>", "<evteRenCommand xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xsi:noNamespaceSchemaLocation = """ + xsdUrl + """>")
-
-        Return cmdXML
-
+        Dim xsdUrl As String = Config.XSDFileURL & "/PCL_GetVersionDetails.xsd"
+        Return cmdDS.GetXml().Replace("<evteRenCommand>", "<evteRenCommand xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xsi:noNamespaceSchemaLocation = """ + xsdUrl + """>")
 
     End Function
 

@@ -12,24 +12,16 @@ Public Class PCLCMD_ReceivedOrder
     End Sub
 
     Public Overrides Function processCommand(ByVal iOrderId As Int64, ByVal sNotifyStatus As String) As String
-        Dim sXML As String = String.Empty
-        Dim cmdXML As String = String.Empty
-        Dim cmdResponseXML As String = String.Empty
+        Dim sXML As String = PrepareXML(iOrderId, sNotifyStatus)
 
-        sXML = PrepareXML(iOrderId, sNotifyStatus)
-
-        cmdResponseXML = WelmeLia.Transform.PostXML(Config.PostUrl.ToString(), sXML, "text/xml")
-
-        Return cmdResponseXML
+        Return WelmeLia.Transform.PostXML(Config.PostUrl.ToString(), sXML, "text/xml")
 
     End Function
 
     Private Function PrepareXML(ByVal iOrderId As Int64, ByVal sNotifyStatus As String) As String
-        Dim cmdXML As String = String.Empty
         Dim cmdDS As DataSet = New DataSet()
         Dim cmdDT As DataTable
         Dim cmdDR As DataRow
-        Dim xmlText As String = String.Empty
 
         cmdDS.DataSetName = "evteRenCommand"
         cmdDT = I_PCLCMD.GetHeaderInformation("OrderReceivedStatus")
@@ -48,15 +40,8 @@ Public Class PCLCMD_ReceivedOrder
         cmdDS.Tables.Add(cmdDT)
         cmdDS.Tables(2).TableName = "Error"
 
-        xmlText = cmdDS.GetXml()
-        cmdXML = String.Empty
-
-        Dim xsdUrl As String = String.Empty
-        xsdUrl = Config.XSDFileURL
-        xsdUrl += "/PCL_ReceivedOrder.xsd"
-        cmdXML = xmlText.Replace("<evteRenCommand>", "<evteRenCommand xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xsi:noNamespaceSchemaLocation = """ + xsdUrl + """>")
-
-        Return cmdXML
+        Dim xsdUrl As String = Config.XSDFileURL & "/PCL_ReceivedOrder.xsd"
+        Return cmdDS.GetXml().Replace("<evteRenCommand>", "<evteRenCommand xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"" xsi:noNamespaceSchemaLocation = """ + xsdUrl + """>")
     End Function
 
 End Class
