@@ -11,22 +11,14 @@ Imports System.Text
 ''' </summary>
 Public Class MyPrintHandler
 
-    Private FileName As String
-    Private sr As System.IO.StreamReader
     Private ds As New DataSet
-    Private blnPreview As Boolean
-    Private fs As FileStream
-    Private OpenFileDialog1 As OpenFileDialog = New OpenFileDialog()
 
     '
     '   Working variables for calculating pagination and where to
     '   print the next byte of the dataset.
     '
-    Private myLastColPrinted As Integer = -1
-    Private myPageWidthExceeded As Boolean = False
     Private myPageNo As Integer = 0
     Private myLinesPrintedSoFar As Integer = 0
-    Private myRowsProcessedSoFar As Integer = -1
     Private myDataSetRows As Integer = 0
     Private myNumberOfColumns As Integer = 0
     Private myTableIndex As Integer = 0
@@ -40,7 +32,6 @@ Public Class MyPrintHandler
     Private myReportTitle As String = ""
     Private myLineThreshold As Integer = 0
     Private myDrawBrush As New SolidBrush(Color.Black)
-    Private myFontFamily As FontFamily
     Private SelectedFontName As String = "Arial Narrow"
     Private myDrawFont16 As New Font(SelectedFontName, 16)
     Private myDrawFontBold16 As New Font(SelectedFontName, 16, FontStyle.Bold)
@@ -381,31 +372,24 @@ Public Class MyPrintHandler
     Private Sub PrintDataSet(ByVal Sender As Object, ByVal ev As PrintPageEventArgs) Handles myDocumentToPrint.PrintPage
         Dim LeftMargin As Single
         Dim RightMargin As Single
-        Dim myColumnWidth As Single
-        Dim strct, mystr As String
+        Dim mystr As String
         Dim xpos, ypos As Single
         Dim ystep As Single = myDrawFont12.GetHeight(ev.Graphics)
         ' Drawing starts at the top margin of the page settings, not at the configured TopMargin.
         ypos = ev.MarginBounds.Top
-        Dim lineoffset As Integer = myLinesPrintedSoFar
-        Dim mySF As New StringFormat
-        Dim mySB As New StringBuilder
-        Dim myPage As New DataSet
         Dim rowheight As Single
         Dim r As DataRow
-        Dim i, j, k, q As Integer
+        Dim i, j, k As Integer
         Dim idxOrder As Integer = -1
         Dim idxOrderItem As Integer = -1
         Dim idxAddons As Integer = -1
         Dim idxModifier As Integer = -1
         Dim idxcontrolMsg As Integer = -1
-        Dim MyDataSet As DataSet = myDataSetToPrint
         ' Any exception below ends the print job and reaches the caller.
         Try
-            Dim WidthofQty, WidthofItem, WidthofAmt, DueAmt, RecWidth As Integer
+            Dim WidthofQty, WidthofItem, WidthofAmt, RecWidth As Integer
             Dim ItemXCordinate As Integer
             Dim AmtXCordinate As Integer
-            Dim TotalAmtXcordinate As Integer
             Dim aFont As Font
             Dim RectWidth As Integer
             ItemXCordinate = CInt(Config.XValueMenuItemName)
@@ -845,7 +829,6 @@ Public Class MyPrintHandler
 
             'Check whether discount and tax are applied or not
             Dim ThereisDiscount As String = ""
-            Dim TaxApplied As Integer = 0
 
             '   insert Coupon Name and Amt when the coupon is applied before tax
             If r.Table.Columns.Contains("CouponType") Then
