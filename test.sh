@@ -8,4 +8,5 @@ bash stubs/services.sh
 export PATH="$PATH:$PWD/stubs/pdfreader"
 # The tests empty the program's data folder: give them their own.
 export XDG_DATA_HOME="${XDG_DATA_HOME:-$(mktemp -d)}"
-MONO_IOMAP=all timeout 50m xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build
+# One test project at a time (-m:1): run side by side, a test host under Mono was seen to crash.
+MONO_IOMAP=all timeout 50m xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test EvdeRix.slnx --no-build -m:1

@@ -191,9 +191,7 @@ Partial Public Class Form1
 
         If (_path.Length > 0) Then
             Try
-                Dim _ascii As New ASCIIEncoding
-                Dim _fileTitle As String = Nothing
-                _fileTitle = Path.Combine(Application.StartupPath, "PrinterApp.pdf")
+                Dim _fileTitle As String = Path.Combine(Application.StartupPath, "PrinterApp.pdf")
 
                 Dim oDataSet As DataSet = New DataSet()
                 Using _reader As New StreamReader(_path)
@@ -330,7 +328,7 @@ Partial Public Class Form1
             ' queue gives 360000. The value goes negative once the timeout has passed.
             Dim _ts As TimeSpan = _currentDateTime.Subtract(Convert.ToDateTime(dr("QueueTime")))
 
-            'Calculate remaining time (in millisecnods) for confirming the order. 
+            'Calculate remaining time (in milliseconds) for confirming the order. 
             Dim _totalMilliSeconds As Long = Convert.ToInt64(ConfigurationManager.AppSettings("TotalTimeOut")) - _ts.TotalMilliseconds
 
             UcProgressBar1.Visible = True
@@ -525,15 +523,13 @@ Partial Public Class Form1
     ''' </summary>
     Public Function HandleStatus(ByVal dr As DataRow) As String
         Dim _millsecs As Long
-        Dim _orderTotalDisplay As String
 
         Dim _status As String = Convert.ToString(dr("Status"))
         Dim _orderDate As DateTime = Convert.ToDateTime(dr("QueueTime"))
         Dim _ts As TimeSpan = DateTime.Now.Subtract(_orderDate)
 
-        'Calculate remaining time (in millisecnods) for confirming the order. 
+        'Calculate remaining time (in milliseconds) for confirming the order. 
         _millsecs = Convert.ToInt64(ConfigurationManager.AppSettings("TotalTimeOut")) - _ts.TotalMilliseconds
-        _orderTotalDisplay = Convert.ToInt64(ConfigurationManager.AppSettings("TotalTimeOut")).ToString
 
 
         Try
@@ -1064,8 +1060,6 @@ Partial Public Class Form1
 
     Private Sub btnTestPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTestPrint.Click
 
-        Dim _currentDateTime As DateTime = System.DateTime.Now
-        Dim _PrinterStatus As String = ""
         Try
             Dim _pDialog As New PrintDialog
             _pDialog.PrinterSettings.PrinterName = ConfigurationManager.AppSettings("DefaultPrinter")
@@ -1135,12 +1129,12 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btnTextPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnTextPrint.Click
-        Dim sfaConfrimationCode As String = "000011112222"
-        If Not sfaConfrimationCode.Length < 12 Then
+        Dim confirmationCode As String = "000011112222"
+        If Not confirmationCode.Length < 12 Then
             ' Each offset counts the spaces already inserted: "000011112222" becomes "0000 1111
             ' 2222 ", with the last insert falling at the end. Codes shorter than 12 characters
             ' are left as they are.
-            sfaConfrimationCode = sfaConfrimationCode.Insert(4, " ").Insert(9, " ").Insert(14, " ")
+            confirmationCode = confirmationCode.Insert(4, " ").Insert(9, " ").Insert(14, " ")
         End If
 
         Dim _gsProcess As New Diagnostics.Process

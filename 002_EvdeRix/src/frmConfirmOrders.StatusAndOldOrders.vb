@@ -595,14 +595,19 @@ Partial Public Class frmConfirmOrders
         ' Enumeration order, not start time, decides which "Online Orders" instance is left
         ' running. Every later match is killed.
         For Each localProcess As Process In Process.GetProcesses(My.Computer.Name)
-            If localProcess.ProcessName = "Online Orders" Then
-                If Process_Counter > 1 Then
-                    MessageBox.Show("Application is already running on this machine.", "Online Orders", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                    localProcess.Kill()
-                Else
-                    Process_Counter = Process_Counter + 1
+            Try
+                If localProcess.ProcessName = "Online Orders" Then
+                    If Process_Counter > 1 Then
+                        MessageBox.Show("Application is already running on this machine.", "Online Orders", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        localProcess.Kill()
+                    Else
+                        Process_Counter = Process_Counter + 1
+                    End If
                 End If
-            End If
+            Catch ex As InvalidOperationException
+                ' A process that ended after it was listed has no name left to read; it is passed
+                ' over, so the start goes on to set up its folders and config.
+            End Try
         Next
     End Sub
 
