@@ -29,19 +29,15 @@ Public Class NCC_POS
         Dim MenuItemId As String = "-1"
         Dim sComments As String = ""
         Dim sLeftComments As String = ""
-        Dim dtOrder As New DataTable
-        Dim dtOrderItem As New DataTable
+        Dim dtOrder As DataTable = dsOrder.Tables("Order")
+        Dim dtOrderItem As DataTable = dsOrder.Tables("OrderItem")
         Dim dtOrderItemAddOn As New DataTable
         Dim dtAddOnOption As New DataTable
-        Dim dtMenuItem As New DataTable
-        dtOrder = dsOrder.Tables("Order")
-        dtOrderItem = dsOrder.Tables("OrderItem")
         If dsOrder.Tables.Contains("OrderItemAddOn") Then dtOrderItemAddOn = dsOrder.Tables("OrderItemAddOn")
         If dsOrder.Tables.Contains("MenuAddOnOption") Then dtAddOnOption = dsOrder.Tables("MenuAddOnOption")
-        dtMenuItem = dsOrder.Tables("NCCMenu")
+        Dim dtMenuItem As DataTable = dsOrder.Tables("NCCMenu")
         Dim sbXML As New StringBuilder()
         Dim sbModifier As New StringBuilder()
-        Dim sbMain As New StringBuilder()
         Dim iOrderItemAddOnCount As Integer = 0
         Dim iAddOnOptionCount As Integer = 0
         Dim iItemId As Integer = 0
@@ -59,13 +55,12 @@ Public Class NCC_POS
             sbXML.AppendLine("<GUEST_INFO>" + dr("FName") + " " + dr("LName") + "</GUEST_INFO>")
             sbXML.AppendLine("<CASH_TIP>" + FormatNumber(CDbl(dr("TipAmt")), 2) + "</CASH_TIP>")
             sbXML.AppendLine("<TRANS_AMT>" + FormatNumber(CDbl(dr("TotalAmt")), 2) + "</TRANS_AMT>")
-            Dim diff As Integer = 0
-            diff = -1 * Convert.ToInt16(dr("ServiceDelay"))
+            Dim delayMinutes As Integer = -1 * Convert.ToInt16(dr("ServiceDelay"))
             If (dr("OrderTimeSelection") = "0") Then
                 sbXML.AppendLine("<REQUESTED_TIMESTAMP>" + Convert.ToDateTime((dr("CreatedOnDateforRest") + " " + dr("CreatedOnTimeforRest"))).ToString("yyyy-MM-dd HH:mm") + "</REQUESTED_TIMESTAMP>")
             Else
                 Dim ScheduledDateTime As DateTime = Convert.ToDateTime(dr("DueOnDateforCust") + " " + dr("DueOnTimeforCust"))
-                ScheduledDateTime = ScheduledDateTime.AddMinutes(diff)
+                ScheduledDateTime = ScheduledDateTime.AddMinutes(delayMinutes)
                 sbXML.AppendLine("<REQUESTED_TIMESTAMP>" + ScheduledDateTime.ToString("yyyy-MM-dd HH:mm") + "</REQUESTED_TIMESTAMP>")
             End If
         Next
@@ -513,7 +508,7 @@ Public Class NCC_POS
             Return input
         End If
         Dim iNextSpace As Integer = input.LastIndexOf(" ", length, StringComparison.Ordinal)
-        Return String.Format("{0}", input.Substring(0, (If(iNextSpace > 0, iNextSpace, length))).Trim())
+        Return input.Substring(0, If(iNextSpace > 0, iNextSpace, length)).Trim()
     End Function
 
 End Class

@@ -21,7 +21,7 @@ Public Class talsaTiaCrypt
 
         Dim ascii As New ASCIIEncoding()
 
-        Dim deskKey As New SHA1CryptoServiceProvider()
+        Dim sha1 As New SHA1CryptoServiceProvider()
 
         Dim sharedKey(15) As Byte
         Dim hash As Byte() = Nothing
@@ -31,10 +31,10 @@ Public Class talsaTiaCrypt
         key = DecodeHardCodedKey()
 
         ascii.GetBytes(key, 0, key.Length, sharedKey, 0)
-        hash = deskKey.ComputeHash(sharedKey)
+        hash = sha1.ComputeHash(sharedKey)
 
         'Get only the required key bytes 
-        For i = 0 To key.Length - 1 Step i + 1
+        For i = 0 To key.Length - 1
             sharedKey(i) = hash(i)
         Next i
 
@@ -54,11 +54,11 @@ Public Class talsaTiaCrypt
         Dim key As Byte() = GenerateKey()
         Dim encryptor As ICryptoTransform = New TripleDESCryptoServiceProvider().CreateEncryptor(key, m_IVector)
         Dim byteStream As New MemoryStream()
-        Dim cryoStream As New CryptoStream(byteStream, encryptor, CryptoStreamMode.Write)
+        Dim encryptStream As New CryptoStream(byteStream, encryptor, CryptoStreamMode.Write)
         Dim ascii As New ASCIIEncoding()
         Dim cryptedBytes As Byte() = ascii.GetBytes(strToEncrypt)
-        cryoStream.Write(cryptedBytes, 0, cryptedBytes.Length)
-        cryoStream.FlushFinalBlock()
+        encryptStream.Write(cryptedBytes, 0, cryptedBytes.Length)
+        encryptStream.FlushFinalBlock()
         Return Convert.ToBase64String(byteStream.ToArray())
     End Function
 
