@@ -135,13 +135,13 @@ Public Class frmUpdatePOSSettings
                 ' A file without the PrintDefault column leaves the checkbox at its designer
                 ' default, which is unchecked.
                 If dsConfig.Tables("ModifierSettings").Columns.Contains("PrintDefault") Then
-                    chbPrintDefault.Checked = IIf(dsConfig.Tables("ModifierSettings").Rows(0).Item("PrintDefault").ToString = "-1", True, False)
+                    chbPrintDefault.Checked = dsConfig.Tables("ModifierSettings").Rows(0).Item("PrintDefault").ToString = "-1"
                 End If
-                chbPackagerPickup.Checked = IIf(dsConfig.Tables("PackagerPrinting").Rows(0).Item("PackagerForPickup").ToString = "-1", True, False)
-                chbPackagerDelivery.Checked = IIf(dsConfig.Tables("PackagerPrinting").Rows(0).Item("PackagerForDelivery").ToString = "-1", True, False)
+                chbPackagerPickup.Checked = dsConfig.Tables("PackagerPrinting").Rows(0).Item("PackagerForPickup").ToString = "-1"
+                chbPackagerDelivery.Checked = dsConfig.Tables("PackagerPrinting").Rows(0).Item("PackagerForDelivery").ToString = "-1"
                 MenuVersion = dsConfig.Tables("MenuXmlVersionNumber").Rows(0).Item("MenuXmlVersion")
-                rdoAldeloPrice.Checked = IIf(dsConfig.Tables("PriceIndicator").Rows(0).Item("CustomerPrice").ToString = "-1", True, False)
-                rdoOnlinePrice.Checked = IIf(dsConfig.Tables("PriceIndicator").Rows(0).Item("CustomerPrice").ToString = "1", True, False)
+                rdoAldeloPrice.Checked = dsConfig.Tables("PriceIndicator").Rows(0).Item("CustomerPrice").ToString = "-1"
+                rdoOnlinePrice.Checked = dsConfig.Tables("PriceIndicator").Rows(0).Item("CustomerPrice").ToString = "1"
                 ' Files without a DueOrder table keep the first delay entry selected above.
                 If dsConfig.Tables.Contains("DueOrder") Then
                     cmbDelay.Text = dsConfig.Tables("DueOrder").Rows(0).Item("Delay")
@@ -171,12 +171,10 @@ Public Class frmUpdatePOSSettings
     End Sub
 
     Private Sub FillEmployee()
-        Dim fillpaid As New DataSet
-        Dim fill As New DataSet
         ' The query result is copied so each combo gets its own table. Two combos bound to one
         ' table would share a currency position and move together.
-        fillpaid = objCF.dsQueryResult("select employeeid, FirstName + ' ' + LastName as Name from EmployeeFiles where EmployeeInActive = False")
-        fill = fillpaid.Copy
+        Dim fillpaid As DataSet = objCF.dsQueryResult("select employeeid, FirstName + ' ' + LastName as Name from EmployeeFiles where EmployeeInActive = False")
+        Dim fill As DataSet = fillpaid.Copy
         If Not (fillpaid Is Nothing) And Not (fill Is Nothing) Then
             If Not (fillpaid.Tables.Count <= 0) And Not (fill.Tables.Count <= 0) Then
                 cmbOnlinePaidEmployee.DataSource = fillpaid.Tables(0)

@@ -1,7 +1,7 @@
 Public Class frmUpdateSettings
-    Private Sub frmEditConfigSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmUpdateSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        Dim totalTimeOut As Long = 0
+        Dim seconds As Long = 0
 
         ddlSoundType.Items.Add("Default")
         ddlSoundType.Items.Add("Voice")
@@ -11,7 +11,7 @@ Public Class frmUpdateSettings
         ReadConfig()
         ' Timeouts are stored in milliseconds and shown in seconds. For example, 45000 is shown as
         ' 45.
-        totalTimeOut = Val(Config.TotalTimeOut) / 1000
+        seconds = Val(Config.TotalTimeOut) / 1000
 
         txtUserId.Text = Config.UserId
         txtPassword.Text = Config.Password
@@ -29,10 +29,10 @@ Public Class frmUpdateSettings
             UpdateErrorLog("Failed to get Machine Id: Update Settings")
         End If
 
-        txtTTO.Text = totalTimeOut
+        txtTTO.Text = seconds
 
-        totalTimeOut = Val(Config.WTO) / 1000
-        txtWTO.Text = totalTimeOut
+        seconds = Val(Config.WTO) / 1000
+        txtWTO.Text = seconds
 
         txtPrinterName.Text = Config.DefaultPrinter
         txtPrinterPort.Text = Config.DefaultPrinterPort
@@ -243,18 +243,18 @@ Public Class frmUpdateSettings
     ''' so the handler then stops.
     ''' </summary>
     Private Sub txtPrintCopies_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtPrintCopies.TextChanged
-        Dim text As String = txtPrintCopies.Text.ToString()
+        Dim text As String = txtPrintCopies.Text
         If text.Length < 0 Then
             txtPrintCopies.Text = "0"
         End If
         Try
-            Dim val As Int32 = Convert.ToInt32(text)
+            Dim copies As Int32 = Convert.ToInt32(text)
 
-            If val < 0 Then
+            If copies < 0 Then
                 txtPrintCopies.Text = "0"
             End If
             ' Values above 3 are clamped to 3, the last entry in the list.
-            If val > 3 Then
+            If copies > 3 Then
                 txtPrintCopies.Text = "3"
             End If
 
