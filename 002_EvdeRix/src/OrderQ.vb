@@ -214,7 +214,6 @@ Public Class OrderQ
 
         Dim drOrderRow As DataRow = Nothing
         Dim condition As String
-        Dim dtmNow As Date
 
         Try
             If System.IO.File.Exists(sXMLFileName) Then
@@ -263,7 +262,6 @@ Public Class OrderQ
             odsOrders.DataSetName = "OldOrdersData"
             odsOrders.Tables(0).TableName = "OldOrder"
 
-            dtmNow = DateTime.Now
             ' Keeps rows where now minus 15 days < QueueTime <= now, so a row queued exactly 15
             ' days ago or later than now is dropped. Invariant formatting lets the # literal parse
             ' under any system culture.

@@ -248,26 +248,26 @@ Private Shared Function WriteProfileString( _
     End Sub
 
     Private Sub PrintPDF(ByVal FileName As String)
-        Dim pdfFileName As String = "AcroRd32.exe"
-        Dim boolResult As Boolean
+        Dim pdfReaderExe As String = "AcroRd32.exe"
+        Dim printerReady As Boolean
 
         If Config.DefaultPrinter Is Nothing Then
             Try
                 Dim prtDialog As System.Windows.Forms.PrintDialog = New System.Windows.Forms.PrintDialog()
                 If prtDialog.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-                    boolResult = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
+                    printerReady = SetDefaultPrinter(prtDialog.PrinterSettings.PrinterName)
                 End If
             Catch ex As Exception
-                boolResult = False
+                printerReady = False
                 CreateErrorLog(ex)
             End Try
         Else
-            boolResult = True
+            printerReady = True
         End If
 
-        If boolResult Then
+        If printerReady Then
             Dim pdfReaderProcess As Process = New Process
-            pdfReaderProcess.StartInfo.FileName = pdfFileName
+            pdfReaderProcess.StartInfo.FileName = pdfReaderExe
             ' /h starts the reader hidden and /t prints the file to the named printer.
             pdfReaderProcess.StartInfo.Arguments = "/h /t """ & FileName & """ """ & Convert.ToString(Config.DefaultPrinter) & """"
             pdfReaderProcess.StartInfo.UseShellExecute = True
@@ -277,7 +277,7 @@ Private Shared Function WriteProfileString( _
             Try
                 pdfReaderProcess.Start()
 
-                Dim intTime As Integer = 0
+                Dim pollCount As Integer = 0
 
                 Dim querySet As New ObjectQuery("SELECT Document FROM Win32_PrintJob")
                 Dim queryResults As New ManagementObjectSearcher(New ManagementScope, querySet)
@@ -285,7 +285,7 @@ Private Shared Function WriteProfileString( _
                 ' Polls about once a second for up to 16 passes. Once a spool job's Document
                 ' equals the bare file name (C:\Orders\12.pdf gives 12.pdf), it waits 5 s more and
                 ' stops polling.
-                While intTime <= 15
+                While pollCount <= 15
                     For Each job As ManagementObject In queryResults.Get
                         For Each jobProperty As PropertyData In job.Properties
                             If jobProperty.Value = FileName.Substring(FileName.LastIndexOf("\") + 1) Then
@@ -295,7 +295,7 @@ Private Shared Function WriteProfileString( _
                         Next
                     Next
 
-                    intTime += 1
+                    pollCount += 1
                     Threading.Thread.Sleep(1000)
                 End While
 

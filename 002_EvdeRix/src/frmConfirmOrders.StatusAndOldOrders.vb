@@ -369,10 +369,10 @@ Partial Public Class frmConfirmOrders
         ' Detection runs only when no receipt printer is configured yet.
         If IsNothing(Config.DefaultPrinter) Then
             Dim query As ObjectQuery = New ObjectQuery("SELECT DeviceID FROM Win32_Printer WHERE Default = True")
-            Dim Search As ManagementObjectSearcher = New ManagementObjectSearcher(New ManagementScope(), query)
+            Dim searcher As ManagementObjectSearcher = New ManagementObjectSearcher(New ManagementScope(), query)
             Dim printerName As String = ""
             Try
-                For Each item As ManagementObject In Search.Get()
+                For Each item As ManagementObject In searcher.Get()
                     ' If several printers match, the last one wins. If WMI reports none, an empty
                     ' name is passed to SetDefaultPrinter.
                     printerName = Convert.ToString(item.Properties("DeviceID").Value)
@@ -658,9 +658,9 @@ Partial Public Class frmConfirmOrders
             ' The WebBrowser is created here on the UI thread. The handler is attached before
             ' DocumentText is assigned, because loading starts on assignment and PrintHTML must
             ' see its completion.
-            Dim whtmlContainer As WebBrowser = New WebBrowser
-            AddHandler whtmlContainer.DocumentCompleted, AddressOf PrintHTML
-            whtmlContainer.DocumentText = e.Result.ToString
+            Dim browser As WebBrowser = New WebBrowser
+            AddHandler browser.DocumentCompleted, AddressOf PrintHTML
+            browser.DocumentText = e.Result.ToString
         End If
     End Sub
 
@@ -721,14 +721,11 @@ Partial Public Class frmConfirmOrders
     ''' </summary>
     Private Sub tmrInternetConn_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrInternetConn.Tick
 
-        Dim connectionDescription As Long
-
         Try
-            Dim Description As Integer = CInt(connectionDescription)
-            Dim ReturnValue As Boolean = InternetGetConnectedState(Description, 0)
-            connectionDescription = Description
+            Dim Description As Integer
+            Dim isConnected As Boolean = InternetGetConnectedState(Description, 0)
 
-            If ReturnValue = True Then
+            If isConnected = True Then
 
                 ' The status text is touched only when DisplayConnectivityStatus is "on", in any
                 ' casing.
@@ -741,10 +738,10 @@ Partial Public Class frmConfirmOrders
                 ' each change between lost and restored prints one slip.
                 If Config.PrintWOConnectivity = "true" And Me.blnPrintWOConnectivity = False Then
                     Me.blnPrintWOConnectivity = True
-                    Dim clsPrintSRV As MyPrintHandler = New MyPrintHandler()
+                    Dim printHandler As MyPrintHandler = New MyPrintHandler()
                     Dim strPrintMsg As String
                     strPrintMsg = "<OrderXMLDS>" & "   <nonOrderMessage>" & "    <Line1>" & Config.RestaurantName.ToString() & "</Line1> " & "<Line2>" & DateTime.Now & "</Line2> " & "<Format2>16Bold</Format2> " & " <Line3>Restored Internet Connection</Line3> " & "<Line4>--------------------------------</Line4>" & "<Action1>ABORT</Action1> " & " </nonOrderMessage>" & "</OrderXMLDS>"
-                    clsPrintSRV.PrintReceipt(False, strPrintMsg, 1)
+                    printHandler.PrintReceipt(False, strPrintMsg, 1)
                 End If
             Else
                 If (Not Config.DisplayConnectivityStatus Is Nothing) AndAlso Config.DisplayConnectivityStatus.ToLower.Equals("on") Then
@@ -767,10 +764,10 @@ Partial Public Class frmConfirmOrders
                 End If
                 If Config.PrintWOConnectivity = "true" And Me.blnPrintWOConnectivity Then
                     Me.blnPrintWOConnectivity = False
-                    Dim clsPrintSRV As MyPrintHandler = New MyPrintHandler()
+                    Dim printHandler As MyPrintHandler = New MyPrintHandler()
                     Dim strPrintMsg As String
                     strPrintMsg = "<OrderXMLDS>" & "   <nonOrderMessage>" & "    <Line1>" & Config.RestaurantName.ToString() & "</Line1> " & "<Line2>" & DateTime.Now & "</Line2> " & "<Format2>16Bold</Format2> " & " <Line3>Lost Internet Connection</Line3> " & "<Line4>--------------------------------</Line4>" & "<Action1>ABORT</Action1> " & " </nonOrderMessage>" & "</OrderXMLDS>"
-                    clsPrintSRV.PrintReceipt(False, strPrintMsg, 1)
+                    printHandler.PrintReceipt(False, strPrintMsg, 1)
                 End If
 
 
