@@ -165,7 +165,6 @@ Public Class PCLCMD_GetPendingOrders
         Dim cmdXML As String = String.Empty
         Dim cmdResponseXML As String = String.Empty
         Dim pclcmdRO As PCLCMD_ReceivedOrder = New PCLCMD_ReceivedOrder()
-        Dim strErrorMessage As String = String.Empty
         Dim objDS As New DataSet()
         Dim strHTML As String = String.Empty
         Dim strCopyHTML As String = "<h2 style=""page-break-before: always;"">COPY</h2>"
@@ -206,7 +205,7 @@ Public Class PCLCMD_GetPendingOrders
 
             If objDS.Tables("Order").Rows.Count > 0 Then
 
-                Dim ClientType As String = "100"
+                Dim printerTypeCode As String = "100"
 
                 Dim ClientTable As String = "Table7"
                 If objDS.Tables.Contains("EvdeRixType") Then
@@ -214,7 +213,7 @@ Public Class PCLCMD_GetPendingOrders
                 End If
                 If objDS.Tables(ClientTable).Rows.Count > 0 Then
 
-                    ClientType = objDS.Tables(ClientTable).Rows(0)("Code").ToString()
+                    printerTypeCode = objDS.Tables(ClientTable).Rows(0)("Code").ToString()
 
                 End If
 
@@ -237,7 +236,7 @@ Public Class PCLCMD_GetPendingOrders
 
                                                                            Try
                                                                                CommonClass.CreateNCCErrorLog("Log1 before GetPdfHTML")
-                                                                               strHTML = GetPdfHTML(objDS, ClientType)
+                                                                               strHTML = GetPdfHTML(objDS, printerTypeCode)
                                                                                CommonClass.CreateNCCErrorLog("Log2 after GetPdfHTML" + strHTML.Length.ToString())
                                                                            Catch ex As Exception
                                                                                CommonClass.CreateNCCErrorLog("Log3 GetPdfHTML error " + ex.Message)
@@ -247,7 +246,7 @@ Public Class PCLCMD_GetPendingOrders
 
                                                                                CommonClass.CreateNCCErrorLog("Log4 before savePDF")
                                                                                If Not String.IsNullOrEmpty(strHTML) Then
-                                                                                   savePDF(strHTML, ClientType)
+                                                                                   savePDF(strHTML, printerTypeCode)
                                                                                    CommonClass.CreateNCCErrorLog("Log5 after savePDF")
                                                                                Else
                                                                                    CommonClass.CreateNCCErrorLog("Log6 after savePDF blank pdf data")
@@ -273,13 +272,13 @@ Public Class PCLCMD_GetPendingOrders
 
 
                     If storeNumOfCopies > 0 Then
-                        If ClientType = "200" And Config.ReceiptFormat = "TEXT" Then
+                        If printerTypeCode = "200" And Config.ReceiptFormat = "TEXT" Then
                             'For POS Client Merge and Print New Receipts as Text.
                             objMergedPrinter.PrintReceipt(False, cmdResponseXML, storeNumOfCopies)
                         Else
                             Dim printMargin
-                            frmConfirmOrders.strHTML = GetOrderHTML(cmdResponseXML, ClientType)
-                            printMargin = getMargin(ClientType)
+                            frmConfirmOrders.strHTML = GetOrderHTML(cmdResponseXML, printerTypeCode)
+                            printMargin = getMargin(printerTypeCode)
                             If storeNumOfCopies > 1 Then
                                 thrdPdf.Join() ' the copies are strHTML, which thrdPdf makes
                                 frmConfirmOrders.copyHTML = strHTML
@@ -343,11 +342,11 @@ Public Class PCLCMD_GetPendingOrders
 
     End Function
 
-    Private Function GetOrderHTML(ByVal stResponseXML As Object, ByVal ClientType As String) As String
+    Private Function GetOrderHTML(ByVal stResponseXML As Object, ByVal PrinterTypeCode As String) As String
 
         Dim dsOrderData As New DataSet()
         ''Prepare data for the HTML file 
-        Dim sPDFHTML As String = Convert.ToString(Config.XSLforHTML)
+        Dim xslBaseUrl As String = Convert.ToString(Config.XSLforHTML)
 
 
         Dim strHTML As String = "Error"
@@ -363,11 +362,11 @@ Public Class PCLCMD_GetPendingOrders
 
             System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
             If dsOrderData.Tables.Count > 0 Then
-                Select Case ClientType
+                Select Case PrinterTypeCode
                     Case "200"
-                        strHTML = WelmeLia.Transform.GenerateHTML(sPDFHTML + "/POS_80mm_HTMLOrder.xsl", dsOrderData)
+                        strHTML = WelmeLia.Transform.GenerateHTML(xslBaseUrl + "/POS_80mm_HTMLOrder.xsl", dsOrderData)
                     Case Else
-                        strHTML = WelmeLia.Transform.GenerateHTML(sPDFHTML + "/EvteRenRestaurantOrder_forHTML.xsl", dsOrderData)
+                        strHTML = WelmeLia.Transform.GenerateHTML(xslBaseUrl + "/EvteRenRestaurantOrder_forHTML.xsl", dsOrderData)
 
                 End Select
 
@@ -429,8 +428,8 @@ Public Class PCLCMD_GetPendingOrders
 
     Private Sub savePDF(ByVal strHTML As String, ByVal PrinterTypeCode As String)
         Dim pdfData As Byte()
-        Dim sPDFHTML As String = Convert.ToString(Config.XSLforPDF)
-        Dim sPdfHtmlPath As String = sPDFHTML + "/RestOrderError.xsl" 'default to Error XSl
+        Dim xslBaseUrl As String = Convert.ToString(Config.XSLforPDF)
+        Dim sPdfHtmlPath As String = xslBaseUrl + "/RestOrderError.xsl" 'default to Error XSl
 
         Dim Top As Integer = 1
         Dim Right As Integer = 1
@@ -442,15 +441,15 @@ Public Class PCLCMD_GetPendingOrders
 
         If Not IsNothing(strHTML) Then
 
-            Dim myObj As New EvdeRix.XMLtoPDFConvert.ConverterService()
+            Dim converter As New EvdeRix.XMLtoPDFConvert.ConverterService()
             Select Case PrinterTypeCode
                 Case "200"
                     paperWidth = 0
                     paperHeight = 0
                     Dim pdfStaticHeight As Integer = -1 'long, Using dynamic Height set it to -1
-                    pdfData = myObj.GeneratePDF(strHTML, paperWidth, paperHeight, Top, Right, Bottom, Left, pdfStaticHeight)
+                    pdfData = converter.GeneratePDF(strHTML, paperWidth, paperHeight, Top, Right, Bottom, Left, pdfStaticHeight)
                 Case Else
-                    pdfData = myObj.GeneratePDF(strHTML)
+                    pdfData = converter.GeneratePDF(strHTML)
             End Select
 
             If Not IsNothing(pdfData) Then
