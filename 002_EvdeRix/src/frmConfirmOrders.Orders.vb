@@ -116,7 +116,7 @@ Partial Public Class frmConfirmOrders
     Private Sub bgwPrinterStatus_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgwPrinterStatus.RunWorkerCompleted
         ' Only non-empty printer status texts are pushed for display.
         If e.Result.ToString.Length > 0 Then
-            StatusStack.Push(CStr(e.Result.ToString))
+            StatusStack.Push(e.Result.ToString)
         End If
     End Sub
 
@@ -290,30 +290,30 @@ Partial Public Class frmConfirmOrders
                 numOfCopies = Math.Min(CInt(Config.NumOfCopies), 3)
 
                 Dim indexHTML As Integer
-                Dim intStringCount As Integer
+                Dim mainHtmlLength As Integer
 
                 indexHTML = e.Result.ToString.IndexOf("<html")
                 ' The digits before the first "<html" give the length of the main document. For
                 ' "1500<html…", indexHTML is 4 and the prefix is "1500". If strHTML has no
                 ' "<html", indexHTML is -1, Substring throws, and the outer Catch logs it, so
                 ' nothing prints.
-                intStringCount = Convert.ToInt32(e.Result.ToString().Substring(0, indexHTML))
+                mainHtmlLength = Convert.ToInt32(e.Result.ToString().Substring(0, indexHTML))
 
                 Dim webBrowser As New WebBrowser
 
                 AddHandler webBrowser.DocumentCompleted, AddressOf PrintHTML
-                webBrowser.DocumentText = e.Result.ToString().Substring(indexHTML, intStringCount)
+                webBrowser.DocumentText = e.Result.ToString().Substring(indexHTML, mainHtmlLength)
 
 
                 If numOfCopies > 1 Then
                     Dim oneMoreWebBrowser As New WebBrowser
                     AddHandler oneMoreWebBrowser.DocumentCompleted, AddressOf PrintHTML
-                    oneMoreWebBrowser.DocumentText = "Copy-1<br>" + e.Result.ToString().Substring(indexHTML + intStringCount)
+                    oneMoreWebBrowser.DocumentText = "Copy-1<br>" + e.Result.ToString().Substring(indexHTML + mainHtmlLength)
                 End If
                 If numOfCopies > 2 Then
                     Dim oneMoreWebBrowser As New WebBrowser
                     AddHandler oneMoreWebBrowser.DocumentCompleted, AddressOf PrintHTML
-                    oneMoreWebBrowser.DocumentText = "Copy-2<br>" + e.Result.ToString().Substring(indexHTML + intStringCount)
+                    oneMoreWebBrowser.DocumentText = "Copy-2<br>" + e.Result.ToString().Substring(indexHTML + mainHtmlLength)
                 End If
 
             Catch ex As Exception
@@ -326,9 +326,7 @@ Partial Public Class frmConfirmOrders
         ' A new order is pulled only when none is on screen. WaitUntilNextOrder sets OrderFormFlag
         ' to True when it returns an order and to False when the queue is empty.
         If Not OrderFormFlag Then
-            Dim dr As DataRow
-            dr = NextOrder()
-            DisplayOrderOnUI(dr)
+            DisplayOrderOnUI(NextOrder())
         End If
 
     End Sub
@@ -507,9 +505,7 @@ Partial Public Class frmConfirmOrders
 
                 ClearLabels()
                 lblStatus.Text = "No Order To Confirm"
-                Dim dr As DataRow
-                dr = NextOrder()
-                DisplayOrderOnUI(dr)
+                DisplayOrderOnUI(NextOrder())
 
             Else
                 lblStatus.Text = "Wrong Code !"
@@ -563,9 +559,7 @@ Partial Public Class frmConfirmOrders
                 If dr("Status") = PCL_EnumData.eStatus.TimedOut.ToString() Then
                     ClearLabels()
                     timeOutOrder()
-                    dr = WaitUntilNextOrder()
-
-                    Return dr
+                    Return WaitUntilNextOrder()
                 End If
 
                 OrderFormFlag = True
@@ -608,15 +602,8 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Private Function NextOrder() As DataRow
-        Dim dr As DataRow = Nothing
         Try
-            dr = WaitUntilNextOrder()
-            If dr Is Nothing Then
-                Return Nothing
-            Else
-                Return dr
-            End If
-
+            Return WaitUntilNextOrder()
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
