@@ -387,14 +387,14 @@ Public Class MyPrintHandler
         Dim idxcontrolMsg As Integer = -1
         ' Any exception below ends the print job and reaches the caller.
         Try
-            Dim WidthofQty, WidthofItem, WidthofAmt, RecWidth As Integer
-            Dim ItemXCordinate As Integer
-            Dim AmtXCordinate As Integer
+            Dim amountX, WidthofItem, WidthofAmt, RecWidth As Integer
+            Dim itemNameX As Integer
+            Dim totalLabelX As Integer
             Dim aFont As Font
             Dim RectWidth As Integer
-            ItemXCordinate = CInt(Config.XValueMenuItemName)
-            WidthofQty = CInt(Config.XValueAmt)
-            AmtXCordinate = CInt(Config.SubTotal)
+            itemNameX = CInt(Config.XValueMenuItemName)
+            amountX = CInt(Config.XValueAmt)
+            totalLabelX = CInt(Config.SubTotal)
             WidthofAmt = CInt(System.Configuration.ConfigurationSettings.AppSettings("RectangleWidthAmt"))
             RectWidth = CInt(Config.RectangleWidthXValueMenuItemName)
             TopMargin = CInt(Config.TopMargin)
@@ -677,7 +677,7 @@ Public Class MyPrintHandler
                     mystr = "$" & Convert.ToDouble(r.Item("Amt").ToString).ToString("#,0.00")
                     ' Box height grows with text length plus one line: e.g. a 6-character price at
                     ' 40 per line is 0.15 of a line plus one.
-                    PrintABoxUnit(ev, mystr, myDrawFontBold12, myDrawBrush, New RectangleF(xpos + WidthofQty, ypos, WidthofAmt, ystep * mystr.Length / NumOfAddOnChars + ystep), ypos, 0)
+                    PrintABoxUnit(ev, mystr, myDrawFontBold12, myDrawBrush, New RectangleF(xpos + amountX, ypos, WidthofAmt, ystep * mystr.Length / NumOfAddOnChars + ystep), ypos, 0)
 
                     'item name
                     mystr = r.Item("MenuItemName").ToString
@@ -707,7 +707,7 @@ Public Class MyPrintHandler
                 End If
                 ' Item names wrap at NumOfItemChars, not NumOfAddOnChars.
                 rowheight = ystep * Math.Ceiling(mystr.Length / NumOfItemChars)
-                PrintABoxUnit(ev, mystr, myDrawFontBold12, myDrawBrush, New RectangleF(xpos + ItemXCordinate, ypos, RectWidth, rowheight), ypos, rowheight)
+                PrintABoxUnit(ev, mystr, myDrawFontBold12, myDrawBrush, New RectangleF(xpos + itemNameX, ypos, RectWidth, rowheight), ypos, rowheight)
 
                 ' Add-ons and modifiers are matched to the item by trimmed OrderItemId. Rows with
                 ' a blank id never match. Every add-on and modifier row is scanned for each item.
@@ -758,7 +758,7 @@ Public Class MyPrintHandler
 
                                 '   print add-ons indented and underneath the line item
                                 rowheight = ystep * Math.Ceiling(mystr.Length / NumOfAddOnChars)
-                                PrintABoxUnit(ev, mystr, myDrawFont12, myDrawBrush, New RectangleF(xpos + ItemXCordinate, ypos, RightMargin, rowheight), ypos, rowheight)
+                                PrintABoxUnit(ev, mystr, myDrawFont12, myDrawBrush, New RectangleF(xpos + itemNameX, ypos, RightMargin, rowheight), ypos, rowheight)
                             End If
                         End If
                     Next
@@ -778,7 +778,7 @@ Public Class MyPrintHandler
                             If r.Table.Columns.Contains("MenuModifierName") Then
                                 mystr = "( " + r.Item("MenuModifierName").ToString + " )"
                                 rowheight = ystep * Math.Ceiling(mystr.Length / NumOfAddOnChars)
-                                PrintABoxUnit(ev, mystr, myDrawFont12, myDrawBrush, New RectangleF(xpos + ItemXCordinate, ypos, RightMargin, rowheight), ypos, rowheight)
+                                PrintABoxUnit(ev, mystr, myDrawFont12, myDrawBrush, New RectangleF(xpos + itemNameX, ypos, RightMargin, rowheight), ypos, rowheight)
                             End If
                         End If
 
@@ -822,9 +822,9 @@ Public Class MyPrintHandler
             '   sub total and amt
             If r.Table.Columns.Contains("PreTaxAmt") Then
                 mystr = "$" & Convert.ToDouble(r.Item("PreTaxAmt").ToString).ToString("#,0.00")
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                 mystr = "Sub Total"
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
             End If
 
             'Check whether discount and tax are applied or not
@@ -838,7 +838,7 @@ Public Class MyPrintHandler
                     If r.Table.Columns.Contains("CouponAmt") Then
                         mystr = "-" & Convert.ToDouble(r.Item("CouponAmt").ToString).ToString("#,0.00")
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Coupon *"
                     If r.Table.Columns.Contains("CouponName") Then
                         mystr = r.Item("CouponName").ToString
@@ -851,7 +851,7 @@ Public Class MyPrintHandler
                     If mystr.Length < 1 Then
                         mystr = "* Online Coupon *"
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
                 End If
             End If
             ' Chain discounts print above Tax when their PreTax flag is "true" or "1", or when the
@@ -864,7 +864,7 @@ Public Class MyPrintHandler
                 End If
                 If ThereisDiscount = "true" Or ThereisDiscount = "1" Then
                     mystr = "-" & Convert.ToDouble(r.Item("DiscountAmt").ToString).ToString("#,0.00")
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Discount *"
                     If r.Table.Columns.Contains("RestChainNotes") Then
                         mystr = r.Item("RestChainNotes").ToString
@@ -875,7 +875,7 @@ Public Class MyPrintHandler
                     If mystr.Length < 1 Then
                         mystr = "* Online Discount *"
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
                 End If
 
             End If
@@ -888,7 +888,7 @@ Public Class MyPrintHandler
                 End If
                 If ThereisDiscount = "true" Or ThereisDiscount = "1" Then
                     mystr = "-" & Convert.ToDouble(r.Item("Discount1Amt").ToString).ToString("#,0.00")
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Payment Discount *"
                     If r.Table.Columns.Contains("Discount1Name") Then
                         mystr = r.Item("Discount1Name").ToString
@@ -900,15 +900,15 @@ Public Class MyPrintHandler
                         mystr = "* Pymnt Type Dscnt *"
                     End If
 
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
                 End If
             End If
 
             If r.Table.Columns.Contains("TaxAmt") Then
                 mystr = "$" & Convert.ToDouble(r.Item("TaxAmt").ToString).ToString("#,0.00") 'TaxAmt
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                 mystr = "Tax"
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
             End If
 
             If r.Table.Columns.Contains("CouponType") Then
@@ -919,7 +919,7 @@ Public Class MyPrintHandler
                     If r.Table.Columns.Contains("CouponAmt") Then
                         mystr = "-" & Convert.ToDouble(r.Item("CouponAmt").ToString).ToString("#,0.00")
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Coupon *"
                     If r.Table.Columns.Contains("CouponName") Then
                         mystr = r.Item("CouponName").ToString
@@ -930,7 +930,7 @@ Public Class MyPrintHandler
                     If mystr.Length < 1 Then
                         mystr = "* Online Coupon *"
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
 
                 End If
 
@@ -943,7 +943,7 @@ Public Class MyPrintHandler
                 End If
                 If ThereisDiscount = "false" Or ThereisDiscount = "0" Then
                     mystr = "-" & Convert.ToDouble(r.Item("DiscountAmt").ToString).ToString("#,0.00")
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Discount *"
                     If r.Table.Columns.Contains("RestChainNotes") Then
                         mystr = r.Item("RestChainNotes").ToString
@@ -954,7 +954,7 @@ Public Class MyPrintHandler
                     If mystr.Length < 1 Then
                         mystr = "* Online Discount *"
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
                 End If
             End If
             '     chain Discount 1
@@ -965,7 +965,7 @@ Public Class MyPrintHandler
                 End If
                 If ThereisDiscount = "false" Or ThereisDiscount = "0" Then
                     mystr = "-" & Convert.ToDouble(r.Item("Discount1Amt").ToString).ToString("#,0.00")
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                     mystr = "* Online Payment Discount *"
                     If r.Table.Columns.Contains("Discount1Name") Then
                         mystr = r.Item("Discount1Name").ToString
@@ -976,24 +976,24 @@ Public Class MyPrintHandler
                     If mystr.Length < 1 Then
                         mystr = "* Pymnt Type Dscnt *"
                     End If
-                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                    PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
                 End If
             End If
             '   insert tips, if any
             If r.Table.Columns.Contains("TipAmt") Then
                 mystr = "$" & Convert.ToDouble(r.Item("TipAmt").ToString).ToString("#,0.00")
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                 mystr = "Tip"
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
             End If
 
             '   insert Service Fee, if any
             If r.Table.Columns.Contains("RestSrvcFee") AndAlso Convert.ToDouble(r.Item("RestSrvcFee").ToString) > 0.001 Then
 
                 mystr = "$" & Convert.ToDouble(r.Item("RestSrvcFee").ToString).ToString("#,0.00")
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + WidthofQty, ypos, 0)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + amountX, ypos, 0)
                 mystr = "Delivery Fee"
-                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + AmtXCordinate, ypos, ystep)
+                PrintAUnit(ev, mystr, myDrawFontBold12, myDrawBrush, xpos + totalLabelX, ypos, ystep)
             End If
 
             '   insert line above total
@@ -1031,7 +1031,7 @@ Public Class MyPrintHandler
             mystr = "(" + thisPayType + ")" + Config.CashTotalString + ""
             PrintAUnit(ev, mystr, myDrawFontBold16, myDrawBrush, xpos, ypos, 0)
             mystr = "$" + TotalAmt.ToString("#,0.00")
-            PrintAUnit(ev, mystr, myDrawFontBold16, myDrawBrush, xpos + WidthofQty, ypos, ystep)
+            PrintAUnit(ev, mystr, myDrawFontBold16, myDrawBrush, xpos + amountX, ypos, ystep)
 
             '  insert card number
             If r.Table.Columns.Contains("CCNumber") Then
