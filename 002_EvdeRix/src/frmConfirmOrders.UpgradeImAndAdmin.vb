@@ -105,9 +105,8 @@ Partial Public Class frmConfirmOrders
 
     Private Sub InitJabberNet()
         Dim blnAuthenticated As Boolean = jabberClient1.IsAuthenticated
-        Dim strConnected As String
-        strConnected = Config.ClientMachineId & Config.ClientLocationId
-        If strConnected <> jabberClient1.User Then
+        Dim expectedUser As String = Config.ClientMachineId & Config.ClientLocationId
+        If expectedUser <> jabberClient1.User Then
             blnAuthenticated = False
         End If
 
@@ -227,13 +226,11 @@ Partial Public Class frmConfirmOrders
             My.Application.DoEvents()
             IM_ReadXmlMsg(msg.Body)
 
-            Dim strFromUser As String = Config.JabberSenderName
-
-            If LCase(strIMCommand.ToString()) = "poll" Then
+            If LCase(strIMCommand) = "poll" Then
                 NoofMessages = NoofMessages + 1
                 addIMMessageXML()
                 IMGetPendingOrderLoop()
-            ElseIf LCase(strIMCommand.ToString()) = "msg" Then
+            ElseIf LCase(strIMCommand) = "msg" Then
                 MsgBox(strIMOrderId)
             End If
 
@@ -278,8 +275,7 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Private Sub grdOldOrders_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdOldOrders.CellContentClick
-        Dim datagrid As DataGridView
-        datagrid = sender
+        Dim datagrid As DataGridView = sender
         If TypeOf datagrid.Columns(e.ColumnIndex) Is DataGridViewButtonColumn AndAlso e.RowIndex >= 0 Then
             If Config.AdminUsername.ToUpper() = "UNDEFINED" Or Config.AdminPassword.ToUpper() = "UNDEFINED" Then
                 MsgBox("Admin user details are not saved.")
@@ -304,14 +300,13 @@ Partial Public Class frmConfirmOrders
     End Sub
 
     Private Shared Function GetOrderId(ByVal OrderNum As String) As Object
-        Dim sCheckedOut As String = String.Empty
-        Dim CurrentDataset As DataSet = New DataSet
+        Dim orderXmlPath As String = FileIO.RetrieveFile(OrderNum.Trim, ".xml")
+        Dim ds As DataSet = New DataSet
         Dim OrderId As Long = 0
 
-        sCheckedOut = FileIO.RetrieveFile(OrderNum.Trim, ".xml")
-        If System.IO.File.Exists(sCheckedOut) Then
-            CurrentDataset.ReadXml(sCheckedOut)
-            OrderId = CurrentDataset.Tables(0).Rows(0).Item("OrderId")
+        If System.IO.File.Exists(orderXmlPath) Then
+            ds.ReadXml(orderXmlPath)
+            OrderId = ds.Tables(0).Rows(0).Item("OrderId")
         End If
 
         Return (OrderId)
