@@ -41,11 +41,11 @@ Partial Public Class frmConfirmOrders
         Dim ds As New DataSet
         Dim strPath As String
         strPath = GetDataStartupPath() & "DATA\CountMaster\OrderMaster.xml"
-        Dim myxml As New Xml.XmlDocument
+        Dim xmlDoc As New Xml.XmlDocument
 
         Dim x As Integer
         Try
-            myxml.Load(strPath)
+            xmlDoc.Load(strPath)
             ds.ReadXml(strPath)
             Dim intRowCnt = ds.Tables(0).Rows.Count - 1
 
@@ -335,11 +335,11 @@ Partial Public Class frmConfirmOrders
 
 
                 If Not strXML.Contains("GetPendingOrders_Response") Then
-                    Dim encoding1 As New System.Text.ASCIIEncoding
-                    Dim stream1 As New MemoryStream(encoding1.GetBytes(strXML))
+                    Dim ascii As New System.Text.ASCIIEncoding
+                    Dim versionStream As New MemoryStream(ascii.GetBytes(strXML))
 
                     Dim dsGetVersion As New DataSet
-                    dsGetVersion.ReadXml(stream1)
+                    dsGetVersion.ReadXml(versionStream)
 
                     If dsGetVersion.Tables.Contains("Table") And dsGetVersion.Tables("Table").Rows.Count > 0 Then
                         Dim fCurrentVersion As Double = dsGetVersion.Tables("Table").Rows(0)("CurrentVersion").ToString()
