@@ -151,9 +151,9 @@ Public Class frmUpdatePOSSettings
                 ' With no config file yet, Print Default starts checked and the location id is
                 ' fetched from the service. An empty reply means the fetch failed.
                 chbPrintDefault.Checked = True
-                Dim str As String = objGetPosUrls.processCommand(Config.XSDFileURL, Config.PostUrl, Config.UserId, Config.Password, "RestaurantLocationId", ConfigurationManager.AppSettings("ConfigVersion"), Config.ClientMachineId & Config.ClientLocationId)
-                txtRestLocation.Text = str
-                If str = "" Then
+                Dim restLocationId As String = objGetPosUrls.processCommand(Config.XSDFileURL, Config.PostUrl, Config.UserId, Config.Password, "RestaurantLocationId", ConfigurationManager.AppSettings("ConfigVersion"), Config.ClientMachineId & Config.ClientLocationId)
+                txtRestLocation.Text = restLocationId
+                If restLocationId = "" Then
                     MessageBox.Show("Possible fix: Remove config file and restart application", "Failed to retrieve config data", MessageBoxButtons.OK)
                 End If
             End If
@@ -393,9 +393,9 @@ Public Class frmUpdatePOSSettings
                     ds = New DataSet
                     objmenu = New OnlineOrderProcessing.Menus
                     dsConfig = New DataSet
-                    Dim error1 As String = ""
+                    Dim configError As String = ""
 
-                    dsConfig = objProOnline.dsOnlineConfig(error1)
+                    dsConfig = objProOnline.dsOnlineConfig(configError)
 
 
                     ' The version is read, incremented and saved, encrypted, before the menu is
@@ -562,33 +562,33 @@ Public Class frmUpdatePOSSettings
                             dsMenuXML.ReadXml(lblStatus1.Text)
                             Dim MenuXmlString As String = dsMenuXML.GetXml
                             dsConfig = New DataSet
-                            Dim error1 As String = ""
+                            Dim configError As String = ""
 
-                            dsConfig = objProOnline.dsOnlineConfig(error1)
+                            dsConfig = objProOnline.dsOnlineConfig(configError)
                             ' When dsOnlineConfig reports an error, Message stays "error" and the
                             ' upload is shown as failed.
-                            If error1 = "" Then
+                            If configError = "" Then
 
                                 ' The RL parameter comes from the saved config file, not from
                                 ' txtRestLocation.
-                                Dim myHttpWebRequest As WebRequest = System.Net.WebRequest.Create(Config.MenuXmlUrl + "?RL=" + dsConfig.Tables("RestLocation").Rows(0).Item("RL_ID"))
+                                Dim request As WebRequest = System.Net.WebRequest.Create(Config.MenuXmlUrl + "?RL=" + dsConfig.Tables("RestLocation").Rows(0).Item("RL_ID"))
 
-                                myHttpWebRequest.Method = "POST"
-                                myHttpWebRequest.ContentType = "text/xml"
+                                request.Method = "POST"
+                                request.ContentType = "text/xml"
                                 ' MenuUploadTimeout is read as milliseconds, for example "60000"
                                 ' for one minute.
-                                myHttpWebRequest.Timeout = CInt(ConfigurationManager.AppSettings("MenuUploadTimeout")) 'value is in milliseconds
+                                request.Timeout = CInt(ConfigurationManager.AppSettings("MenuUploadTimeout")) 'value is in milliseconds
                                 Dim postBuffer As Byte() = System.Text.Encoding.UTF8.GetBytes(MenuXmlString)
                                 ' ContentLength is the UTF-8 byte count, not the character count,
                                 ' and it must be set before GetRequestStream.
-                                myHttpWebRequest.ContentLength = postBuffer.Length
-                                uploadStream = myHttpWebRequest.GetRequestStream
+                                request.ContentLength = postBuffer.Length
+                                uploadStream = request.GetRequestStream
                                 uploadStream.Write(postBuffer, 0, postBuffer.Length)
                                 ' The request body has to be closed before GetResponse sends it.
                                 ' The variable is then reused for the response stream, so the
                                 ' Finally block closes whichever stream it currently holds.
                                 uploadStream.Close()
-                                response = myHttpWebRequest.GetResponse()
+                                response = request.GetResponse()
                                 uploadStream = response.GetResponseStream()
                                 rdr = New StreamReader(uploadStream)
                                 Message = rdr.ReadToEnd()
