@@ -35,12 +35,16 @@ Public Class OrderQ
     ''' </summary>
     Public Shared Sub addOrder(ByVal drOrderRow As DataRow)
         ''Need to read the XML before adding
+        Dim tempStack As Queue = OrderDataQ
 
         If Not drOrderRow Is Nothing Then
 
-            OrderDataQ.Enqueue(drOrderRow)
+            ' tempStack is the same Queue object as OrderDataQ, so updateXML already sees this
+            ' row.
+            tempStack.Enqueue(drOrderRow)
 
             updateXML()
+            OrderDataQ = tempStack
 
             ''Log a message to the view
             frmConfirmOrders.StatusStack.Push(Convert.ToString("New order arrived #" & drOrderRow("OrderNumber")))
