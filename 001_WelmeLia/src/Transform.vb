@@ -357,10 +357,9 @@ Public Class Transform
             ' Resetting first keeps a Set left over from an earlier call from releasing the wait
             ' before this response arrives.
             allDone.Reset()
-            ' The body is written in its own callback. The wait below depends only on the response
-            ' callback, which is the only place that sets allDone.
+            ' The body is written in its own callback, which then asks for the response. The wait
+            ' below ends when the response callback, or a failed request stream, sets allDone.
             objReq.BeginGetRequestStream(New AsyncCallback(AddressOf CallBack_At_GetRequestByteData), requestObj)
-            objReq.BeginGetResponse(New AsyncCallback(AddressOf CallBack_At_GetResponse), requestObj)
             allDone.WaitOne()
             ' An error status or a failed connection is thrown here, to the caller.
             If Not requestObj.Failure Is Nothing Then Throw requestObj.Failure
@@ -372,12 +371,21 @@ Public Class Transform
     End Function
     Private Shared Sub CallBack_At_GetRequestByteData(ByVal asyn As IAsyncResult)
         Dim req As AsyncRequest = CType(asyn.AsyncState, AsyncRequest)
-        ' End the operation
-        Dim postStream As Stream = req.RequestState.EndGetRequestStream(asyn)
-        ' Write to the request stream.
+        Try
+            ' End the operation
+            Dim postStream As Stream = req.RequestState.EndGetRequestStream(asyn)
+            ' Write to the request stream.
 
-        postStream.Write(req.RequestByteData, 0, req.RequestByteData.Length)
-        postStream.Close()
+            postStream.Write(req.RequestByteData, 0, req.RequestByteData.Length)
+            postStream.Close()
+            ' The response is asked for only once the whole body is written: asked for earlier,
+            ' Mono can send the body twice, and the extra bytes start the next request on the
+            ' same connection.
+            req.RequestState.BeginGetResponse(New AsyncCallback(AddressOf CallBack_At_GetResponse), req)
+        Catch ex As Exception
+            req.Failure = ex
+            allDone.Set()
+        End Try
     End Sub
     Private Shared Sub CallBack_At_GetResponse(ByVal asyn As IAsyncResult)
         Dim req As AsyncRequest = CType(asyn.AsyncState, AsyncRequest)

@@ -114,6 +114,13 @@ Public Class TransformTests
     End Sub
 
     <Fact>
+    Public Sub AsyncPost_ThrowsWhenTheServerCannotBeReached()
+        Dim post = Threading.Tasks.Task.Run(Function() WelmeLia.Transform.AsyncPost("http://127.0.0.1:1/", "x"))
+        Dim failed = Assert.Throws(Of AggregateException)(Sub() post.Wait(TimeSpan.FromSeconds(30)))
+        Assert.IsType(Of WebException)(failed.InnerException)
+    End Sub
+
+    <Fact>
     Public Sub AsyncPost_ReleasesEachConnectionForTheNext()
         Dim posts = Threading.Tasks.Task.Run(Sub()
                                                  For i = 1 To 3
