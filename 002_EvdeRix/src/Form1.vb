@@ -1115,16 +1115,20 @@ Partial Public Class Form1
     Private Sub IsAlreadyRunning()
         Dim counter As Integer = 1
         For Each _process As Process In Process.GetProcesses(My.Computer.Name)
-            If (_process.ProcessName = "EvdeRix") Then
-                If (_process.MainModule.FileName = Application.ExecutablePath) Then
-                    If counter > 1 Then
-                        MessageBox.Show("Application is already running on this machine.", "EvdeRix", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                        Process.GetCurrentProcess.Kill()
-                    Else
-                        counter += 1
+            Try
+                If (_process.ProcessName = "EvdeRix") Then
+                    If (_process.MainModule.FileName = Application.ExecutablePath) Then
+                        If counter > 1 Then
+                            MessageBox.Show("Application is already running on this machine.", "EvdeRix", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            Process.GetCurrentProcess.Kill()
+                        Else
+                            counter += 1
+                        End If
                     End If
                 End If
-            End If
+            Catch ex As InvalidOperationException
+                ' A process that ended after it was listed has no name left to read; it is passed over.
+            End Try
         Next
     End Sub
 
