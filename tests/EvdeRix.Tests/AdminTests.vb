@@ -96,6 +96,9 @@ Public Class AdminTests
     Public Sub WeeklyScheduleSavedThroughTheFormComesBackOnTheNextLoad()
         FreshConfig()
         Dim name = "Dinner " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        ' A known start: the service holds a schedule, as after any first save. On an empty list Mono's
+        ' grid commits a blank row of its own, which Save Schedules would send as well.
+        Call New RestSchedule().SaveRestSchedule(Config.AdminUsername, Config.AdminPassword, Config.ClientLocationId, Config.AdminWebServiceURL, "", "Lunch", "11:00", "14:00", "", "", "11:30", "13:30", "11:00", "13:30", "0", "1")
         Using form As New frmManageSchedule(), dialogs = Answer(DialogResult.OK)
             form.Show()
             Ctl(Of DataGridView)(form, "grdDays").Rows(0).Cells("SunSchedule").Value = name
